@@ -1,0 +1,14 @@
+using Warehouse.DAL.LCL;
+using Warehouse.Model.LCL;
+using Warehouse.Code;
+
+namespace Warehouse.BLL.LCL
+{
+     public class LCLBLL
+     {
+          #region 变量
+          private LCLDal LCLDalobj = new LCLDal();
+        
+          #endregion
+     }
+}

@@ -1,0 +1,8 @@
+using System.Web;
+
+namespace Warehouse.Code
+{
+    public class Authorize
+    {
+    }
+}

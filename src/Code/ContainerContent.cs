@@ -1,0 +1,9 @@
+using Warehouse.Model.LCL;
+
+namespace Warehouse.Code
+{
+     public static class ContainerContent
+     {
+          public static string OriginPlace = "ZX";
+     }
+}

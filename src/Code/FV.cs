@@ -1,0 +1,13 @@
+namespace Warehouse.Code
+{
+    public static class Common
+    {
+       public static int DBType;
+    }
+
+    enum DB
+    {
+        sqlserver,
+        mysql
+    }
+}

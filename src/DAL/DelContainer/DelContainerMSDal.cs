@@ -1,0 +1,50 @@
+using Warehouse.Models.whMS;
+using System.Collections.Generic;
+using System.Linq;
+using System.Web;
+using Z.EntityFramework.Plus;
+using Dapper;
+using Warehouse.DAL.ReturnStock;
+using Warehouse.DAL.StockIn;
+using System;
+using System.Net.Http;
+
+namespace Warehouse.DAL.DelContainer
+{
+    public class DelContainerMSDal
+    {
+
+        /// <summary>
+        /// 从柜子上删除某个栈板
+        /// </summary>
+        /// <param name="pallet"></param>
+        public void DelPallet(string Pallet)
+        {
+            using (whMSModel context =new whMSModel())
+            {
+                string Container = context.tcontainerpallets.Where(a => a.palletno== Pallet).FirstOrDefault().containerno;
+           context.tcontainerpallets.Where(a => a.palletno== Pallet).Delete();
+           context.tcontainers.Where(a => a.containerno == Container).Update(x => new tcontainer() { state = "doing" });
+          context.tcontainerpallets.Where(a => a.containerno == Container).Update(x => new tcontainerpallet() { status = "doing" });
+          //柜子上已没有栈板时删除柜子
+          context.tcontainers.Where(a => !context.tcontainerpallets.Any(b => b.containerno == Container) && a.containerno == Container).Delete();
+          var stock = context.tstockinlogs.Where(a => a.status == 2 && a.id == context.tstockinlogs.Where(b => b.palletno == Pallet).Max(c => c.id));
+          if (stock.FirstOrDefault() != null)
+          {
+              int LocationId = stock.FirstOrDefault().storagelocationid;
+              stock.Update(x => new tstockinlog() { status = -1 });
+              List<treturnstocklog> returnlogs = new List<treturnstocklog>();
+              returnlogs.Add(new treturnstocklog() { pallet = Pallet, storagelocationid = LocationId, createtime = DateTime.Now, createuser = HttpContext.Current.Request.Cookies["userid"].Value });
+              new ReturnStockMSDal().ReturnStockLog(returnlogs);
+              new StockInMSDal().UpdatePalletStatus(1, Pallet);
+              //库位上已没有在库栈板时释放库位
+              context.tlocationconditions.Where(a => !context.tstockinlogs.Where(b => b.status == 2 && b.storagelocationid == LocationId).Any() && a.storagelocationid == LocationId).Update(x => new tlocationcondition() { status = "N" });
+          }
+          context.tdelcontainerlogs.Add(new tdelcontainerlog() { container = Container, pallet = Pallet, createtime = DateTime.Now, createuser = HttpContext.Current.Request.Cookies["userid"].Value });
+              context.SaveChanges();
+            }
+        }
+
+
+    }
+}

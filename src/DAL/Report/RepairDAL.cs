@@ -1,0 +1,31 @@
+using System.Collections.Generic;
+using System.Linq;
+using Warehouse.Models.mesModel;
+using Warehouse.ViewModels;
+using Warehouse.Models.SysModel;
+using Warehouse.Tools;
+using System.Data.Entity;
+using EntityFramework.Extensions;
+using AutoMapper;
+using System.Linq.Dynamic;
+using System.Data.SqlClient;
+using static SelvaNor.Api.CommonController;
+using Dapper;
+using SelvaNor.DAL;
+
+namespace Warehouse.DAL.Report
+{
+    public class RepairDal
+    {
+        public List<object> Repair(string bt, string et,string sale_order,string workorder) 
+        {
+            using (mesModel meslmpDB = new mesModel())
+            {
+                ReportDal reportDal = new ReportDal();
+                string sql = reportDal.RepairSql(bt, et, sale_order, workorder);
+                var data = meslmpDB.DynamicListFromSql(sql);
+                return data.ToList();
+            }
+        }
+    }
+}

@@ -1,0 +1,23 @@
+using System.Collections.Generic;
+using System.Linq;
+using System.Web;
+using Warehouse.Models.mesModel;
+using Dapper;
+using SelvaNor.DAL;
+
+namespace Warehouse.DAL.YL
+{
+    public class UpshiftRateDal
+    {
+        public List<dynamic> Upshift(string wo, string bt, string et)
+        {
+            using (var mesConn = new mesModel())
+            {
+                ReportDal rlog = new ReportDal();
+                string sqlStr = rlog.UpshiftSql(wo, bt, et);
+                var enumModel = mesConn.DynamicListFromSql(sqlStr, null);
+                return enumModel.ToList();
+            }
+        }
+    }
+}

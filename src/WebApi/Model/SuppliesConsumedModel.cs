@@ -1,0 +1,20 @@
+using System.ComponentModel.DataAnnotations;
+using System.Web;
+
+namespace Warehouse.WebApi.Model
+{
+  /// <summary>
+  /// Supplies consumed filter requiring workshop, work order and sales values.
+  /// </summary>
+  public class SuppliesConsumedModel
+  {
+    [Required]
+    public string WorkShop { get; set; }
+
+    [Required]
+    public string WorkOrder { get; set; }
+
+    [Required]
+    public string Sales { get; set; }
+  }
+}

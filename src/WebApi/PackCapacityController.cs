@@ -1,0 +1,24 @@
+using Warehouse.DAL.Report;
+using Warehouse.NewModel;
+using System.Web.Http;
+using System.Collections.Generic;
+using Warehouse.ExportModel;
+
+namespace Warehouse.WebApi
+{
+    public class PackCapacityController : ApiController
+    {
+        PackCapacityDal DT = new PackCapacityDal();
+        [Route("api/PackCapacity/PackCapacityStat")]
+        [HttpPost]
+        public IHttpActionResult Repair(dynamic para)
+        {
+            string saleorder = para.saleorder;
+            string workorder = para.workorder;
+            string workshopno = para.workshop;
+
+            List<object> result = DT.PackCapacity(workshopno, workorder, saleorder);
+            return Json(result);
+        }
+    }
+}

@@ -1,0 +1,27 @@
+using System.Web;
+using Warehouse.DAL.TestDataDetail;
+using System.Data.Entity;
+using Newtonsoft.Json;
+using Warehouse.ViewModels;
+using Warehouse.DAL.Common;
+using System.Linq.Dynamic;
+using System.Web.Http;
+using System.Web.UI;
+using Warehouse.BLL;
+using Warehouse.WebApi.Return;
+using System.Net.Http;
+using System.Net.Http.Headers;
+using NPOI.XSSF.UserModel;
+using NPOI.SS.UserModel;
+
+namespace Warehouse.WebApi
+{
+    public partial class TestDataDetailController : BaseController
+    {
+        /// <summary>
+        /// Web API builds a new controller for each request, so every request gets its own
+        /// data-access instance through this field initializer.
+        /// </summary>
+        private Warehouse.DAL.TestDataDetail.TestDataDetail db = new DAL.TestDataDetail.TestDataDetail();
+    }
+}

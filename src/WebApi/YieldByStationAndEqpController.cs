@@ -1,0 +1,22 @@
+using System.Web.Http;
+using Warehouse.DAL.YieldByStationAndEqp;
+
+namespace Warehouse.WebApi
+{
+    public class YieldByStationAndEqpController : ApiController
+    {
+        /// <summary>
+        /// One instance per controller, and Web API creates a controller per request.
+        /// </summary>
+        private YieldByStationAndEqp YBSAE = new YieldByStationAndEqp();
+        [Route("api/YieldByStationAndEqp/Station_capacity")]
+        [HttpPost]
+        public IHttpActionResult Station_capacity(dynamic para)
+        {
+            // The posted body is bound as dynamic, so field names are only checked inside
+            // Station_capacity, not at binding.
+            dynamic a = YBSAE.Station_capacity(para );
+            return Json(a);
+        }
+    }
+}
