@@ -130,7 +130,7 @@ Public Class FrmEingangsHistorie
         Me.dgEingang.Columns("LieferantID").Visible = False
         Me.dgEingang.Columns("HerstellerID").Visible = False
         Me.dgEingang.Columns("LieferantID").Visible = False
-        Me.dgEingang.Columns("LagerortID").Visible = False
+        Me.dgEingang.Columns("LagerOrtID").Visible = False
     End Sub
 
     Private Sub cboArtikel_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboArtikel.SelectedIndexChanged

@@ -36,9 +36,9 @@ Public Class FrmEntschadungshistorie
         If Len(Trim(s)) > 0 Then s = " where " & s
         PopulateEntschadungshistorieDescriptive(s)
         dgEntschadungshistorie.DataSource = globalDataset.Tables("TblEntschadungshistorieDescriptive")
-        dgEntschadungshistorie.Columns("EntschadungID").Visible = False
+        dgEntschadungshistorie.Columns("entschadungID").Visible = False
         dgEntschadungshistorie.Columns("ArtikelID").Visible = False
-        dgEntschadungshistorie.Columns("EingangID").Visible = False
+        dgEntschadungshistorie.Columns("eingangID").Visible = False
     End Sub
 
     Private Sub cboArtikel_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboArtikel.SelectedIndexChanged

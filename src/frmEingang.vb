@@ -162,7 +162,7 @@ Public Class FrmEingang
             ElseIf Len(Trim(j)) = 0 Then
                 sqlStr = "Insert into eingang(ArtikelID, LieferantID, HerstellerID, LieferungDatum, Anzahl, Restliche, EinzelPreis, Beschreibung, CurrentSession) values (" & c & "," & k & "," & h & ",'" & tDatum & "'," & b & "," & b & "," & g & ",'" & d & "', True)"
             End If
-            executeCommand(sqlStr)
+            executeNonQuery(sqlStr)
 
         End If
         If eingangIDToEdit <> "" Then
@@ -240,7 +240,7 @@ Public Class FrmEingang
         PopulateEingangDescriptiveTable("", "TblEingangDescriptive", onlyCurrent)
         dgEingang.DataSource = globalDataset.Tables("TblEingangDescriptive")
 
-        dgEingang.Columns("eingangID").Visible = False
+        dgEingang.Columns("EingangID").Visible = False
         dgEingang.Columns("ArtikelID").Visible = False
         dgEingang.Columns("LieferantID").Visible = False
         dgEingang.Columns("LagerOrtID").Visible = False

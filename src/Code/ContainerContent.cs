@@ -1,4 +1,3 @@
-using Warehouse.Model.LCL;
 
 namespace Warehouse.Code
 {

@@ -1,6 +1,5 @@
 using Warehouse.DAL;
 using System.Web.Http;
-using Warehouse.Entity.CTM;
 using System;
 using Warehouse.DAL.Report;
 using System.Text.RegularExpressions;

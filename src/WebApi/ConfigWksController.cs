@@ -2,7 +2,6 @@ using Warehouse.DAL;
 using Warehouse.DAL.Report;
 using System.Collections.Generic;
 using System.Web.Http;
-using Warehouse.Entity.CTM;
 
 
 namespace Warehouse.WebApi

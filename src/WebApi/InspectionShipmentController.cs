@@ -1,12 +1,7 @@
-using Warehouse.DAL.Inspect;
 using Warehouse.DAL.InspectionShipment;
 using Warehouse.DAL.LCL;
-using Warehouse.DAL.Log;
-using Warehouse.DAL.org;
 using Warehouse.DAL.Shipment;
 using Warehouse.Models.whMS;
-using Warehouse.Service;
-using Warehouse.Utils;
 using System;
 using System.Collections.Generic;
 using System.Web;
@@ -223,7 +218,7 @@ namespace Warehouse.WebApi
 
 
             //出货单的集装箱
-            tcontainer container1 = new tcontainer();
+            Models.whMS.tcontainer container1 = new Models.whMS.tcontainer();
             container1.customno = Convert.ToString(para.shipmentinfo.CustomerNo);
             container1.driveno = Convert.ToString(para.shipmentinfo.DriveNo);
             container1.driver = Convert.ToString(para.shipmentinfo.Driver);

@@ -1,35 +1,26 @@
 using NPOI.HSSF.UserModel;
 using NPOI.SS.UserModel;
-using Warehouse.Affair;
-using Warehouse.BasicCommon;
 using Warehouse.Code;
-using Warehouse.Common.Log;
 using Warehouse.DAL.LCL;
-using Warehouse.DAL.MES;
-using Warehouse.DAL.OBA;
 using Warehouse.DAL.ReturnStock;
 using Warehouse.DAL.StockIn;
-using Warehouse.Models.Location;
-using Warehouse.Models.MES;
-using Warehouse.Models.OBA;
 using Warehouse.Models.whMS;
-using Warehouse.Sign;
 using Warehouse.WebApi.Model;
-using Warehouse.WPF.Code;
-using Exceptions;
 using System;
 using System.Collections.Generic;
 using System.Data;
 using System.Linq;
 using System.Net.Http;
 using System.Web.Http;
-using Warehouse.DAL.SysParam;
-using Warehouse.Models.SysParam;
 
 namespace Warehouse.WebApi
 {
     public partial class LCLController:BaseController
     {
+        private LCLMSDal LCLMSDalObj = new LCLMSDal();
+        private StockInMSDal StockInMSDalObj = new StockInMSDal();
+        private ReturnStockMSDal ReturnStockMSDalObj = new ReturnStockMSDal();
+
         //LCL拼柜拼接
         [HttpPost]
         [Route("api/LCL/GetData")]
@@ -74,7 +65,7 @@ namespace Warehouse.WebApi
                             continue;
                         }
 
-                        var QCLocationNo = StockInMSDalObj.PalletIsQC(item);
+                        dynamic QCLocationNo = StockInMSDalObj.PalletIsQC(item);
 
                         if (QCLocationNo != null)
                         {
@@ -90,7 +81,7 @@ namespace Warehouse.WebApi
                             }
                         }
 
-                        if (Warehouse.Code.Common.DBType == 0)
+                        if (global::Warehouse.Code.Common.DBType == 0)
                         {
 
                         var row = new tcontainerpallet();

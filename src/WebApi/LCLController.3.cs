@@ -7,15 +7,11 @@ using Newtonsoft.Json.Linq;
 using Dapper;
 using System.Transactions;
 using System.Data.SqlClient;
-using Warehouse.Model;
 using Warehouse.BLL;
-using Warehouse.WebApi.StaticData;
-using Warehouse.Helper;
 using System.Net.Http;
 using System.IO.Compression;
 using System.Net.Http.Headers;
 using System.Linq.Expressions;
-using Z.EntityFramework.Plus;
 
 namespace Warehouse.WebApi
 {

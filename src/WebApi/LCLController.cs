@@ -1,13 +1,9 @@
 using Warehouse.DAL.LCL;
-using Warehouse.Operator;
-using Warehouse.WebApi.Filter;
-using Warehouse.WebApi.Platform;
 using Warehouse.WebApi;
 using Dapper;
 using System.Collections.Generic;
 using System.Web;
 using System.Web.Http;
-using System.Web.Optimization;
 using System.Web.Routing;
 
 namespace Warehouse.WebApi

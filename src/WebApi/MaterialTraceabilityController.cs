@@ -1,21 +1,10 @@
 using System.Web;
 using System.Web.Http;
-using Warehouse.WebApi.Filters;
 using Warehouse.DAL;
-using Warehouse.Framework;
-using Warehouse.Framework.Conversions;
-using Warehouse.Framework.Extensions;
-using Warehouse.Model;
-using Warehouse.Model.InMode;
-using Warehouse.Model.InMode.OutBoundShipMgt;
-using Warehouse.Model.InModel;
 using Dal = Warehouse.DAL;
 using AutoMapper.QueryableExtensions;
 using System.Data.Entity;
 using Warehouse;
-using Warehouse.Framework.Common;
-using Warehouse.Framework.Extensions.Encrypt;
-using Warehouse.ViewModels.Report;
 using Warehouse.DAL.Report;
 
 namespace Warehouse.WebApi

@@ -13,7 +13,7 @@ namespace Warehouse.WebApi
     public class OrdersController : BaseController
     {
 
-        Warehouse.DAL.Order.Order order = new Warehouse.DAL.Order.Order();
+        global::Warehouse.DAL.Order.Order order = new global::Warehouse.DAL.Order.Order();
 
 
         [HttpPost]
@@ -99,7 +99,7 @@ namespace Warehouse.WebApi
             var resultList = order.QueryWorkshop();
             var keyList = new List<dynamic>();
             keyList.Add(new { key = "选择车间", value = "" });
-            resultList.ForEach((x) =>
+            resultList.ForEach((dynamic x) =>
             {
                 keyList.Add(new { key = x.descriptions, value = x.area_code });
             });
@@ -139,7 +139,7 @@ namespace Warehouse.WebApi
             var resultList = order.QueryMachineByStatus(model.Station, model.WorkShop);
             var keyList = new List<dynamic>();
             keyList.Add(new { key = "选择机台", value = "" });
-            resultList.ForEach((x) =>
+            resultList.ForEach((dynamic x) =>
             {
                 keyList.Add(new { key = x.wks_desc, value = x.wks_id });
             });
@@ -153,7 +153,7 @@ namespace Warehouse.WebApi
             var resultList = order.QueryMachine(model.WorkShop);
             var keyList = new List<dynamic>();
             keyList.Add(new { key = "选择机台", value = "" });
-            resultList.ForEach((x) =>
+            resultList.ForEach((dynamic x) =>
             {
                 keyList.Add(new { key = x.wks_desc, value = x.wks_id });
             });

@@ -1,8 +1,6 @@
 using Warehouse.DAL.Report;
-using Warehouse.NewModel;
 using System.Web.Http;
 using System.Collections.Generic;
-using Warehouse.ExportModel;
 
 namespace Warehouse.WebApi
 {

@@ -1,5 +1,4 @@
 using Warehouse.DAL.Packdalhistory;
-using Warehouse.NewModel;
 using System.Collections.Generic;
 using System.Data.Entity;
 using System.Web.Http;

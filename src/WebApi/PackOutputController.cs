@@ -1,8 +1,6 @@
 using System.Collections.Generic;
 using Warehouse.DAL.PackOutput;
-using Warehouse.NewModel;
 using System.Web.Http;
-using Warehouse.ExportModel;
 using System.Text.RegularExpressions;
 
 namespace Warehouse.WebApi

@@ -16,7 +16,6 @@ using Warehouse.Models.Permission;
 
 using System.Data.OleDb;
 using Z.EntityFramework.Plus;
-using MS = Warehouse.Models.whMS;
 using Warehouse.Code;
 using Dapper;
 using MySql.Data.MySqlClient;
@@ -24,6 +23,7 @@ using MySql.Data.Types;
 
 namespace Warehouse.WebApi
 {
+    using MS = global::Warehouse.Models.whMS;
     [RoutePrefix("api/Permission")]
     public class PermissionController : ApiController
     {

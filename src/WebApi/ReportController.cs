@@ -8,7 +8,6 @@ using System.Net.Http.Headers;
 using System.Web;
 using System.Web.Configuration;
 using System.Web.Http;
-using Warehouse.Common;
 using Warehouse.DAL.Report;
 using Warehouse.Models;
 using Warehouse.Models.mesMysqlModel;

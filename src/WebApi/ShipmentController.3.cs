@@ -5,12 +5,9 @@ using Dapper;
 using Warehouse.DAL;
 using Warehouse.Models;
 using Warehouse.DAL.Shipment;
-using Warehouse.Models.Shipment;
 using Warehouse.WebApi;
 using Newtonsoft.Json;
 using Warehouse.DAL.LCL;
-using Warehouse.Models.LCL;
-using Warehouse.Areas.Article.Entities;
 
 namespace Warehouse.WebApi
 {

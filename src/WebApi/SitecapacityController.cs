@@ -1,8 +1,4 @@
 using Warehouse.BLL;
-using Warehouse.DAL.MenuAuthorize;
-using Warehouse.DAL.MES;
-using Warehouse.DAL.StationMachine;
-using Warehouse.Utility;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
 using System.Data;
@@ -25,7 +21,7 @@ namespace Warehouse.WebApi
         /// request on this controller.
         /// </summary>
         static DbUtility dbhelp = new DbUtility(ConfigurationManager.ConnectionStrings["mesConn"].ToString(), DbProviderType.MySql);
-        Warehouse.DAL.Sitecapacity.Sitecapacity scp = new Warehouse.DAL.Sitecapacity.Sitecapacity();
+        global::Warehouse.DAL.Sitecapacity.Sitecapacity scp = new global::Warehouse.DAL.Sitecapacity.Sitecapacity();
 
         [Route("QueryQCInfo"), HttpPost]
         public IHttpActionResult QueryQCInfo([FromBody] dynamic para)

@@ -1,13 +1,9 @@
 using System.Net.Http;
 using System.Web.Http;
 using System.Collections.Generic;
-using Warehouse.HelpClasses;
 using Warehouse.DAL.StockIn;
 using Warehouse.DAL.LCL;
 using Warehouse.Models;
-using Warehouse.Resource;
-using Warehouse.TimeHelper;
-using Warehouse.MessageHelper;
 using System.Data.Entity.Infrastructure;
 using System.Data.Entity.Validation;
 

@@ -178,7 +178,7 @@ namespace Warehouse.WebApi
                 List<object> result = new List<object>();
                 if (Common.DBType == DBType.MSSQL)
                 {
-                    var condition = StockInMSdal.QueryLocationCondictionValue(model.LocationId);
+                    dynamic condition = StockInMSdal.QueryLocationCondictionValue(model.LocationId);
                     // Every field is turned into a string. If the lookup yields null, the first
                     // member access throws and the action returns the failure below.
                     result.Add(new

@@ -1,12 +1,9 @@
 using System;
 using System.Web.Http;
 using Warehouse.DAL.Report;
-using Warehouse.Model.Report;
 using Newtonsoft.Json;
-using Warehouse.CommonData.Pagination;
 using AutoMapper;
 using System.Text.RegularExpressions;
-using Warehouse.ControllersData.WfViewData;
 
 namespace Warehouse.WebApi
 {

@@ -1,9 +1,5 @@
 using System.Collections.Generic;
 using System.Web;
-using Warehouse.DAL.Admin;
-using Warehouse.DAL.BO;
-using Warehouse.DAL.Model;
-using Warehouse.DAL.Warehouse.Common;
 using Warehouse.DAL.Report;
 using System.Web.Http;
 

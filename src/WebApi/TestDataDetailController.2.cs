@@ -10,8 +10,7 @@ using MySql.Data.MySqlClient;
 using System.Data;
 namespace Warehouse.WebApi
 {
-    [RoutePrefix("api/TestDataDetail")]
-    public class TestDataDetailController : BaseController
+    public partial class TestDataDetailController : BaseController
     {
         /// <summary>
         /// 查询

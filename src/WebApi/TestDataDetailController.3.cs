@@ -4,11 +4,8 @@ using Warehouse.DAL.TestDataDetail;
 
 namespace Warehouse.WebApi
 {
-    [RoutePrefix("api/TestDataDetail")]
-    public class TestDataDetailController : BaseController
+    public partial class TestDataDetailController : BaseController
     {
-        TestDataDetail db = new TestDataDetail();
-
 
         [Route("QueryDataFake")]
         [HttpPost]

@@ -8,8 +8,7 @@ using Warehouse.WebApi.Model;
 
 namespace Warehouse.WebApi
 {
-    [RoutePrefix("api/TestDataDetail")]
-    public class TestDataDetailController : BaseController
+    public partial class TestDataDetailController : BaseController
     {
         /// <summary>
         /// 下载最终功率测试报表

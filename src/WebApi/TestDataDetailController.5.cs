@@ -42,7 +42,7 @@ namespace Warehouse.WebApi
                 // number of cell styles per workbook, so creating a style per cell would fail on
                 // large exports.
                 ICellStyle dateStyle3 = workbook.CreateCellStyle();
-                dateStyle3.Alignment = HorizontalAlignment.CENTER;
+                dateStyle3.Alignment = HorizontalAlignment.Center;
                     //sheet
                     ISheet sheet1 = null;
                     //第一步 获取数据库里的数据 遍历数据 赋值到cell里面

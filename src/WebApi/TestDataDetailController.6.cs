@@ -2,13 +2,9 @@ using System.Web;
 using Warehouse.DAL.TestDataDetail;
 using System.Data.Entity;
 using Newtonsoft.Json;
-using Warehouse.ViewModels;
-using Warehouse.DAL.Common;
-using System.Linq.Dynamic;
 using System.Web.Http;
 using System.Web.UI;
 using Warehouse.BLL;
-using Warehouse.WebApi.Return;
 using System.Net.Http;
 using System.Net.Http.Headers;
 using NPOI.XSSF.UserModel;
@@ -22,6 +18,6 @@ namespace Warehouse.WebApi
         /// Web API builds a new controller for each request, so every request gets its own
         /// data-access instance through this field initializer.
         /// </summary>
-        private Warehouse.DAL.TestDataDetail.TestDataDetail db = new DAL.TestDataDetail.TestDataDetail();
+        private global::Warehouse.DAL.TestDataDetail.TestDataDetail db = new DAL.TestDataDetail.TestDataDetail();
     }
 }

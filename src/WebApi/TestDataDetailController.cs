@@ -1,10 +1,6 @@
 using System;
 using AutoMapper;
 using Newtonsoft.Json;
-using Warehouse.DAL.Common;
-using Warehouse.Model;
-using Warehouse.Model.ReqParam;
-using Warehouse.Model.RspEntity;
 using System.Net.Http;
 using System.Web.Http;
 using Warehouse.DAL.TestDataDetail;

@@ -4,10 +4,8 @@ using Warehouse.DAL;
 using Newtonsoft.Json;
 using System.Runtime.Serialization.Json;
 using Newtonsoft.Json.Converters;
-using Warehouse.DAL.RBAC;
 using Warehouse.DAL.Report;
 using Warehouse.DAL.WOStatus;
-using Warehouse.Model.DTO.WOStatus;
 
 namespace Warehouse.WebApi
 {
@@ -19,7 +17,7 @@ namespace Warehouse.WebApi
     public class WOStatusController : ApiController
     {
         // 实体操作对象
-        Warehouse.DAL.WOStatus.WOStatus wos = new Warehouse.DAL.WOStatus.WOStatus();
+        global::Warehouse.DAL.WOStatus.WOStatus wos = new global::Warehouse.DAL.WOStatus.WOStatus();
 
         #region 订单进度2.0
 

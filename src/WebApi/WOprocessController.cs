@@ -4,10 +4,8 @@ using Warehouse.DAL;
 using Newtonsoft.Json;
 using System.Runtime.Serialization.Json;
 using Newtonsoft.Json.Converters;
-using Warehouse.DAL.RBAC;
 using Warehouse.DAL.Report;
 using Warehouse.DAL.WOprocess;
-using Warehouse.Model.DTO.WOprocess;
 
 namespace Warehouse.WebApi
 {
@@ -18,7 +16,7 @@ namespace Warehouse.WebApi
     public class WOprocessController : ApiController
     {
         // 实体操作对象
-        Warehouse.DAL.WOprocess.WOprocess wop = new Warehouse.DAL.WOprocess.WOprocess();
+        global::Warehouse.DAL.WOprocess.WOprocess wop = new global::Warehouse.DAL.WOprocess.WOprocess();
 
         #region 订单进度
 

@@ -2,7 +2,6 @@ using System.Collections.Generic;
 using System.Web.Http;
 using Warehouse;
 using Warehouse.DAL;
-using Warehouse.Model;
 using Warehouse.DAL.Report;
 
 namespace Warehouse.WebApi

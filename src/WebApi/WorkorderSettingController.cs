@@ -5,7 +5,6 @@ using System.Web.Http;
 using System.Linq.Expressions;
 using Newtonsoft.Json;
 using Warehouse.DAL.WorkorderSetting;
-using Warehouse.DAL.Home;
 
 namespace Warehouse.WebApi
 {

@@ -10,11 +10,10 @@ using System.Data.SqlClient;
 using Warehouse.Code;
 using System.Web;
 using Dapper;
-using Route = System.Web.Http.RouteAttribute;
 
 namespace Warehouse.WebApi
 {
-    public class stockinController : BaseController
+    public partial class stockinController : BaseController
     {
 
         /// <summary>
@@ -192,7 +191,7 @@ namespace Warehouse.WebApi
                 }
                 else
                 {
-                    Warehouse.Models.tlocationcondition locationcondition = null;
+                    global::Warehouse.Models.tlocationcondition locationcondition = null;
 
                     pack_pallets wmspallet = StockIndal.QueryPallet(palletno);//直接读取wms托盘信息
                     if (wmspallet != null)
@@ -215,7 +214,7 @@ namespace Warehouse.WebApi
                     locationcondition = StockIndal.QueryLocationCondiction(shelfid);
                     if (locationcondition == null)
                     {
-                        Warehouse.Models.tlocationcondition newlocationcondition = new Warehouse.Models.tlocationcondition();
+                        global::Warehouse.Models.tlocationcondition newlocationcondition = new global::Warehouse.Models.tlocationcondition();
 
                         if ((bool)para.selectcondiction.powergrade)
                         {
@@ -287,7 +286,7 @@ namespace Warehouse.WebApi
                     }
 
                     //存入记录
-                    Warehouse.Models.tstockinlog stockin = new Warehouse.Models.tstockinlog();
+                    global::Warehouse.Models.tstockinlog stockin = new global::Warehouse.Models.tstockinlog();
                     stockin.palletno = palletno;
                     stockin.status = 2;//已入库
                     stockin.storagelocationid = shelfid; ;

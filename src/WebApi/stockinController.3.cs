@@ -2,21 +2,17 @@ using System;
 using System.Collections.Generic;
 using System.Net.Http;
 using System.Web.Http;
-using Warehouse.Commons;
 using Warehouse.Models;
 using Warehouse.DAL;
 using Warehouse.DAL.StockIn;
 using System.Web;
 using Warehouse.Models.whMS;
-using Z.EntityFramework.Plus;
 using Dapper;
-using Warehouse.DAL.Common;
 
 namespace Warehouse.WebApi
 {
     public partial class stockinController : BaseController
     {
-        StockInMSDal StockInMSdal;
 
         #region 托盤上架
 
@@ -27,7 +23,7 @@ namespace Warehouse.WebApi
             // The body is dynamic, so a missing container or palletno field throws at runtime.
             string container = para.container.ToString();
             int location = para.location;
-            tlocationcondition normalloc = new tlocationcondition();
+            Models.whMS.tlocationcondition normalloc = new Models.whMS.tlocationcondition();
             List<dynamic> inJsonArray = new List<dynamic>();
             // normalloc and inJsonArray are filled through ref by the DAL call, so their initial
             // empty values are what the client receives if the call leaves them untouched.

@@ -3,12 +3,7 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Data;
 using Warehouse.DAL.LCL;
-using static Warehouse.DAL.StockInMS.StockInMSDal;
 using Newtonsoft.Json;
-using WareHouseService.BLL;
-using Warehouse.ERP_DAL.LclIbService;
-using Warehouse.ERP_DAL.LclService;
-using Warehouse.ERP_DAL;
 
 namespace Warehouse.WebApi
 {
@@ -29,7 +24,7 @@ namespace Warehouse.WebApi
             var info = new LCLMSDal().QueryPalletAndProduct(Pallet).FirstOrDefault();
             List<dynamic> dy = new List<dynamic>();
             //循环所有库位信息
-            foreach (var item in allLocationList)
+            foreach (dynamic item in allLocationList)
             {
                 // A status other than "Y", null included, skips every check and always lists the
                 // location.
@@ -42,12 +37,12 @@ namespace Warehouse.WebApi
                     if (!Convert.IsDBNull(item.powergrade) && info.powergrade.ToString() != item.powergrade) { canUse = false; }
                     if (!Convert.IsDBNull(item.igrade) && info.igrade != item.igrade) { canUse = false; }
                     if (!Convert.IsDBNull(item.finalgrade) && info.finalgrade != item.finalgrade) { canUse = false; }
-                    if (!Convert.IsDBNull(item.color) && info.mod_color != item.color) { canUse = false; }
+                    if (!Convert.IsDBNull(item.color) && info.color != item.color) { canUse = false; }
                     // The cell count, crystal type and module spec columns are converted to int
                     // before comparing, so a non-numeric stored value throws here.
-                    if (!Convert.IsDBNull(item.cellqty) && info.cell_qty != Convert.ToInt32(item.cellqty)) { canUse = false; }
-                    if (!Convert.IsDBNull(item.bartype) && info.crys_type_id != Convert.ToInt32(item.bartype)) { canUse = false; }
-                    if (!Convert.IsDBNull(item.modulespec) && info.mod_spec_id != Convert.ToInt32(item.modulespec)) { canUse = false; }
+                    if (!Convert.IsDBNull(item.cellqty) && info.cellqty != Convert.ToInt32(item.cellqty)) { canUse = false; }
+                    if (!Convert.IsDBNull(item.bartype) && info.bartype != Convert.ToInt32(item.bartype)) { canUse = false; }
+                    if (!Convert.IsDBNull(item.modulespec) && info.modulespec != Convert.ToInt32(item.modulespec)) { canUse = false; }
                     if (canUse)
                     {
                         dy.Add(item);

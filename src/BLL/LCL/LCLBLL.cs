@@ -1,5 +1,4 @@
 using Warehouse.DAL.LCL;
-using Warehouse.Model.LCL;
 using Warehouse.Code;
 
 namespace Warehouse.BLL.LCL

@@ -11,7 +11,6 @@ using System.Reflection;
 using System.Web;
 using System.Web.Mvc;
 using Warehouse.Code;
-using Warehouse.Utility;
 using Warehouse.Models;
 
 namespace Warehouse.Controllers.Report
@@ -951,7 +950,6 @@ namespace Warehouse.Controllers.Report
             InventoryDT.Columns[icol++].ColumnName = "VPM";
             InventoryDT.Columns[icol++].ColumnName = "IPM";
             InventoryDT.Columns[icol++].ColumnName = "RS";
-            InventoryDT.Columns[icol++].ColumnName = "RSH";
             InventoryDT.Columns[icol++].ColumnName = "RSH";
             InventoryDT.Columns[icol++].ColumnName = "EFF";
             InventoryDT.Columns[icol++].ColumnName = "ENV_TEMP";

@@ -2,7 +2,6 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Web;
 using System.Configuration;
-using Warehouse.Common.Helper;
 using System.Data;
 using System.Data.Common;
 using System.Data.SqlClient;

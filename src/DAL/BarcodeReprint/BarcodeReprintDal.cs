@@ -1,10 +1,8 @@
 using Dapper;
-using JHInterface.DAL.RepairApply;
 using SelvaNor.DAL;
 using MySql.Data.MySqlClient;
 using System.Collections.Generic;
 using System.Linq;
-using Warehouse.Models.BarcodeReprint;
 using Warehouse.Models.mesModel;
 
 namespace Warehouse.DAL.BarcodeReprint
@@ -17,7 +15,7 @@ namespace Warehouse.DAL.BarcodeReprint
             {
                 var reportDal = new ReportDal();
                 var sql = reportDal.ReprintSql(wo,  sn,  bt,  et);
-                var table = mesEntity.DynamicListFromSql(sql, null);
+                var table = mesEntity.DynamicListFromSql(sql, reportDal.Param);
                 return table.ToList();
             }
         }

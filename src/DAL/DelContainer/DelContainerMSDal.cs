@@ -45,6 +45,40 @@ namespace Warehouse.DAL.DelContainer
             }
         }
 
+        //托盘在柜及库存信息: container, pallet and the pallet's latest stock-in record; a pallet never
+        //stocked in reads stockinstatus 0 and location ''
+        private const string StockInfoSql = @"select a.containerno as container,a.palletno,b.id as stockinlogid,isnull(b.status,0) as stockinstatus
+      ,b.storagelocationid,isnull(c.locationname,'') as location,b.storagelocationconditionid,a.createtime
+from wh.dbo.tcontainerpallet a
+left join wh.dbo.tstockinlog b on b.id = (select max(id) from wh.dbo.tstockinlog d where d.palletno = a.palletno)
+left join wh.dbo.tstoragelocation c on c.id = b.storagelocationid
+";
+
+        /// <summary>
+        /// 根据柜号查询托盘及库存信息; null when the container holds no pallet.
+        /// </summary>
+        public List<dynamic> QueryStockInfoByContianer(string Container)
+        {
+            using (whMSModel context = new whMSModel())
+            {
+                var result = context.DynamicListFromSql(StockInfoSql + "where a.containerno = @container order by a.createtime desc",
+                    new Dictionary<string, object>() { { "container", Container } }).ToList();
+                return result.Count != 0 ? result : null;
+            }
+        }
+
+        /// <summary>
+        /// 根据托盘查询所在柜及库存信息
+        /// </summary>
+        public List<dynamic> QueryStockInfoByPallet(string Pallet)
+        {
+            using (whMSModel context = new whMSModel())
+            {
+                return context.DynamicListFromSql(StockInfoSql + "where a.palletno = @pallet order by a.createtime desc",
+                    new Dictionary<string, object>() { { "pallet", Pallet } }).ToList();
+            }
+        }
+
 
     }
 }

@@ -1,8 +1,6 @@
 using System.Data.Entity.Validation;
 using Warehouse.Models;
-using Warehouse.DbOperation;
 using Warehouse.Models.mesModel;
-using Warehouse.Models.mesModel.V_PackingInfo;
 using Dapper;
 
 namespace Warehouse.DAL.EveryStationLotInfo

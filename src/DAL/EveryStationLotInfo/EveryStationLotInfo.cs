@@ -1,10 +1,7 @@
 using System;
 using System.Net.Http.Headers;
 using System.Web;
-using Warehouse.Helper;
 using Warehouse.Models.mesModel;
-using Warehouse.Models.Warehouse;
-using Warehouse.Helper.NPOIExcelTool;
 using MySql.Data.MySqlClient;
 using Dapper;
 

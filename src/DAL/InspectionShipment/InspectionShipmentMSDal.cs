@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.Linq;
 using Warehouse.Models.whMS;
 using Dapper;
-using Z.EntityFramework.Plus;
 
 namespace Warehouse.DAL.InspectionShipment
 {

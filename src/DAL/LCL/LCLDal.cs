@@ -3,7 +3,6 @@ using Warehouse.Models;
 using System.Collections.Generic;
 using System.Linq;
 using System.Web;
-using Z.EntityFramework.Plus;
 using Dapper;
 using System;
 using MySql.Data.MySqlClient;

@@ -1,4 +1,3 @@
-using Warehouse.DAL.OBAspotCheck;
 using Warehouse.Models.mesModel;
 using System;
 using System.Collections.Generic;

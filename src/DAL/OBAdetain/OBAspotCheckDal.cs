@@ -3,8 +3,6 @@ using System.Collections.Generic;
 using System.Configuration;
 using System.Linq;
 using System.Data;
-using Warehouse.Common.db;
-using Warehouse.Common;
 
 namespace Warehouse.DAL.OBAdetain
 {

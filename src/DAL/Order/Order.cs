@@ -7,10 +7,8 @@ using Newtonsoft.Json.Linq;
 using Dapper;
 using Warehouse.Models.mesModel;
 using Warehouse.Models.mesMysqlModel;
-using RawSQLControl;
 using MySql.Data.MySqlClient;
 using System.Data.SqlClient;
-using RawSQLControl.Strategy;
 
 namespace Warehouse.DAL.Order
 {
@@ -53,6 +51,24 @@ namespace Warehouse.DAL.Order
                 {
                     return null;
                 }
+            }
+        }
+        /// <summary>
+        /// One row whose count is the number of the sale order's modules that are on a pallet
+        /// (assembly_status rows with a pallet number, over all of the order's work orders).
+        /// </summary>
+        public IEnumerable<object> GETorder(string order)
+        {
+            using (var db = new mesModel())
+            {
+                string strSql = @"SELECT count(a.pallet_nbr) as [count]
+FROM [mes_main].[dbo].[assembly_status] a
+inner join mes_main.dbo.wo_mfg b
+on a.workorder = b.workorder
+where b.sale_order = @order";
+                DynamicParameters dy = new DynamicParameters();
+                dy.Add("@order", order);
+                return Extend.DynamicListFromSql(db, strSql, dy).ToList();
             }
         }
         /// <summary>

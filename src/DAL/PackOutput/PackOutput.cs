@@ -4,8 +4,6 @@ using System.Linq;
 using System.Web;
 using Dapper;
 using Warehouse.Models.mesModel;
-using Warehouse.Models.glModel;
-using Warehouse.Models.whModel;
 using System.Data.Common;
 using MySql.Data.MySqlClient;
 using System.Data;

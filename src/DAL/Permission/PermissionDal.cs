@@ -409,6 +409,19 @@ namespace Warehouse.DAL.Permission
                
             }
         }
+        /// <summary>
+        /// The permissions (with their Remark, the action name they grant) a user holds through
+        /// any of its roles.
+        /// </summary>
+        public List<tpermission> GetUserPermission(int userid)
+        {
+            using (var wh = new whModel())
+            {
+                var roleIds = wh.tuserroles.Where(a => a.UserId == userid).Select(a => a.RoleId);
+                var permissionIds = wh.trolepermissions.Where(a => roleIds.Contains(a.RoleId)).Select(a => a.PermissionId);
+                return wh.tpermissions.Where(a => permissionIds.Contains(a.PermissionId)).ToList();
+            }
+        }
         #endregion
     }
 }

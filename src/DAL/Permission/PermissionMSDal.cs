@@ -416,6 +416,20 @@ namespace Warehouse.DAL.Permission
             }
         }
 
+        /// <summary>
+        /// The permissions (with their Remark, the action name they grant) a user holds through
+        /// any of its roles.
+        /// </summary>
+        public List<tpermission> GetUserPermission(int userid)
+        {
+            using (whMSModel mModel = new whMSModel())
+            {
+                var roleIds = mModel.tuserroles.Where(x => x.UserId == userid).Select(x => x.RoleId);
+                var permissionIds = mModel.trolepermissions.Where(x => roleIds.Contains(x.RoleId)).Select(x => x.PermissionId);
+                return mModel.tpermissions.Where(x => permissionIds.Contains(x.PermissionId)).ToList();
+            }
+        }
+
 
 
 

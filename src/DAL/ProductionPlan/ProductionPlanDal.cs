@@ -2,8 +2,6 @@ using MySql.Data.MySqlClient;
 using System.Collections.Generic;
 using System.Linq;
 using System.Web;
-using Warehouse.Common;
-using Warehouse.Common.LogHelper;
 using Warehouse.Models;
 using Warehouse.Models.mesModel;
 

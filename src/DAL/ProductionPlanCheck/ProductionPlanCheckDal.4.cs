@@ -1,10 +1,6 @@
 using MySql.Data.MySqlClient;
-using Warehouse.DAL.TableMap;
 using System;
 using Dapper;
-using Warehouse.Entities;
-using Warehouse.Entities.ViewModel;
-using Warehouse.Utilities;
 
 namespace Warehouse.DAL.ProductionPlanCheck
 {

@@ -2,8 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Data;
 using System.Data.Common;
-using Warehouse.Utiliity;
-using Warehouse.Model;
 
 
 namespace Warehouse.DAL.ProductionPlanCheck

@@ -2,7 +2,6 @@ using System;
 using System.Linq;
 using System.Web;
 using Warehouse.Models.mesModel;
-using Warehouse.Common;
 using System.Configuration;
 namespace Warehouse.DAL.Report
 {

@@ -13,7 +13,7 @@ namespace Warehouse.DAL.Report
             {
                 ReportDal rd = new ReportDal();
                 string sql = rd.BeforeCapacitySql();
-                var data_list = Extend.DynamicListFromSql(mesCs, sql);
+                var data_list = Extend.DynamicListFromSql(mesCs, sql, rd.Param);
                 return data_list.ToList();
             }
         }
@@ -23,7 +23,7 @@ namespace Warehouse.DAL.Report
             {
                 ReportDal rd = new ReportDal();
                 string sql = rd.AfterCapacitySql();
-                var data_list = Extend.DynamicListFromSql(mesCs, sql);
+                var data_list = Extend.DynamicListFromSql(mesCs, sql, rd.Param);
                 return data_list.ToList();
             }
         }

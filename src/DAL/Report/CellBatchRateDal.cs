@@ -13,7 +13,7 @@ namespace Warehouse.DAL.Report
             {
                 ReportDal tr = new ReportDal();
                 string sql = tr.CellBatchRateSql(sale_order, workorder, area_code);
-                var data_list = Extend.DynamicListFromSql(mesCs, sql);
+                var data_list = Extend.DynamicListFromSql(mesCs, sql, tr.Param);
                 return data_list.ToList();
             }
         }

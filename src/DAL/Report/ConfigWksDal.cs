@@ -1,4 +1,3 @@
-using SelvaNor.DAL;
 using System;
 using System.Collections.Generic;
 using System.Linq;

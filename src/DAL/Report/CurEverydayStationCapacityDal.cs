@@ -13,7 +13,7 @@ namespace Warehouse.DAL.Report
             {
                 ReportDal cd = new ReportDal();
                 string sql = cd.CurEverydayStationCapacitySql(workshop, station, year, month);
-                var data_list = Extend.DynamicListFromSql(mesCs, sql);
+                var data_list = Extend.DynamicListFromSql(mesCs, sql, cd.Param);
                 return data_list.ToList();
             }
         }

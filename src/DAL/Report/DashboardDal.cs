@@ -5,9 +5,7 @@ using System.Linq;
 using System.Net.Http;
 using System.Web.UI;
 using Dapper;
-using Warehouse.Models.TestDataModel;
 using Warehouse.Models.mesModel;
-using SelvaNor.DAL;
 using System.Web.Http;
 using Warehouse.Models.mesMysqlModel;
 

@@ -3,7 +3,6 @@ using System.Linq;
 using System.Net.Http;
 using System.Web.UI;
 using Dapper;
-using Warehouse.Models.TestDataModel;
 using Warehouse.Models.mesModel;
 using SelvaNor.DAL;
 using System.Web.Http;
@@ -19,7 +18,7 @@ namespace Warehouse.DAL.Report
                 ReportDal rd = new ReportDal();
                 var sql = rd.LinePositionsSql(sale_order, workorder);
    
-                var results = mm.DynamicListFromSql(sql, null);
+                var results = mm.DynamicListFromSql(sql, rd.Param);
                 return results.ToList();
             }
         } 

@@ -13,7 +13,7 @@ namespace Warehouse.DAL.Report
             {
                 ReportDal rd = new ReportDal();
                 string sql = rd.MaterialLotSql(orignbr, lotnbr, wo);
-                var data_list = Extend.DynamicListFromSql(mesCs, sql);
+                var data_list = Extend.DynamicListFromSql(mesCs, sql, rd.Param);
                 return data_list.ToList();
             }
         }

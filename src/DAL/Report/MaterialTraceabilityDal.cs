@@ -3,7 +3,6 @@ using System.Linq;
 using System.Net.Http;
 using System.Web.UI;
 using Dapper;
-using Warehouse.Models.TestDataModel;
 using Warehouse.Models.mesModel;
 using SelvaNor.DAL;
 using System.Web.Http;
@@ -18,7 +17,7 @@ namespace Warehouse.DAL.Report
             {
                 ReportDal rd = new ReportDal();
                 var sql = rd.MaterialTraceabilitySql(lot_nbr, orig_batch_nbr,  serial_nbr, bt,  et, wks_desc, area_code);
-                var results = mm.DynamicListFromSql(sql, null);
+                var results = mm.DynamicListFromSql(sql, rd.Param);
                 return results.ToList();
             }
         } 

@@ -5,8 +5,6 @@ using System.Dynamic;
 using System.Linq;
 using System.Web;
 using System.Web.Http;
-using Warehouse.Common;
-using Warehouse.Common.LogHelper;
 using Warehouse.Models;
 using Warehouse.Models.mesModel;
 

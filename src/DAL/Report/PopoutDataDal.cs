@@ -3,7 +3,6 @@ using System.Linq;
 using System.Net.Http;
 using System.Web.UI;
 using Dapper;
-using Warehouse.Models.TestDataModel;
 using Warehouse.Models.mesModel;
 using SelvaNor.DAL;
 using System.Web.Http;
@@ -33,6 +32,7 @@ namespace Warehouse.DAL.Report
                 else
                 {
                     sql = rd.PopoutDataSql(workshop, workorder, field);
+                    param = rd.Param;
                 }
 
                 var results = mm.DynamicListFromSql(sql, param);
@@ -49,7 +49,7 @@ namespace Warehouse.DAL.Report
                 ReportDal rd = new ReportDal();
                 sql = rd.ProduincSql(workshop, workorder,   saleorder, station, bt, et, field , worktime);
 
-                var results = mm.DynamicListFromSql(sql, null);
+                var results = mm.DynamicListFromSql(sql, rd.Param);
                 return results.ToList();
             }
         }
@@ -61,7 +61,7 @@ namespace Warehouse.DAL.Report
                 ReportDal rd = new ReportDal();
                 sql = rd.ProduincSqlnew(workshop, workorder, saleorder, station, bt, et, field);
 
-                var results = mm.DynamicListFromSql(sql, null);
+                var results = mm.DynamicListFromSql(sql, rd.Param);
                 return results.ToList();
             }
         }
@@ -74,7 +74,7 @@ namespace Warehouse.DAL.Report
                 ReportDal rd = new ReportDal();
                 sql = rd.ProduincSql2(workshop, workorder, saleorder, station, wksid, bt, et, field, worktime);
 
-                var results = mm.DynamicListFromSql(sql, null);
+                var results = mm.DynamicListFromSql(sql, rd.Param);
                 return results.ToList();
             }
         }
@@ -87,7 +87,7 @@ namespace Warehouse.DAL.Report
                 ReportDal rd = new ReportDal();
                 sql = rd.ProduincSql2new(workshop, workorder, saleorder, station, wksid, bt, et, field);
 
-                var results = mm.DynamicListFromSql(sql, null);
+                var results = mm.DynamicListFromSql(sql, rd.Param);
                 return results.ToList();
             }
         }

@@ -2,15 +2,9 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using Warehouse.Models.mesModel;
-using Warehouse.ViewModels;
-using Warehouse.Models.SysModel;
-using Warehouse.Tools;
 using System.Data.Entity;
-using EntityFramework.Extensions;
 using AutoMapper;
-using System.Linq.Dynamic;
 using System.Data.SqlClient;
-using static SelvaNor.Api.CommonController;
 using Dapper;
 namespace Warehouse.DAL.Report
 {

@@ -1,18 +1,11 @@
 using System.Collections.Generic;
 using System.Linq;
 using Warehouse.Models.mesModel;
-using Warehouse.ViewModels;
-using Warehouse.Models.SysModel;
-using Warehouse.Tools;
 using System.Data.Entity;
-using EntityFramework.Extensions;
 using AutoMapper;
-using System.Linq.Dynamic;
 using System.Data.SqlClient;
-using static SelvaNor.Api.CommonController;
 using Dapper;
 using SelvaNor.DAL;
-using Warehouse.Models.InvtModel;
 
 namespace Warehouse.DAL.Report
 {
@@ -24,7 +17,7 @@ namespace Warehouse.DAL.Report
             {
                 ReportDal reportDal = new ReportDal();
                 string sql = reportDal.receivedanddepositSql(bt,et,name, locationname, sale_order);
-                var data = meslmpDB.DynamicListFromSql(sql);
+                var data = meslmpDB.DynamicListFromSql(sql, reportDal.Param);
                 return data.ToList();
             }
         }

@@ -1,15 +1,9 @@
 using System.Collections.Generic;
 using System.Linq;
 using Warehouse.Models.mesModel;
-using Warehouse.ViewModels;
-using Warehouse.Models.SysModel;
-using Warehouse.Tools;
 using System.Data.Entity;
-using EntityFramework.Extensions;
 using AutoMapper;
-using System.Linq.Dynamic;
 using System.Data.SqlClient;
-using static SelvaNor.Api.CommonController;
 using Dapper;
 using SelvaNor.DAL;
 
@@ -23,7 +17,7 @@ namespace Warehouse.DAL.Report
             {
                 ReportDal reportDal = new ReportDal();
                 string sql = reportDal.RepairSql(bt, et, sale_order, workorder);
-                var data = meslmpDB.DynamicListFromSql(sql);
+                var data = meslmpDB.DynamicListFromSql(sql, reportDal.Param);
                 return data.ToList();
             }
         }

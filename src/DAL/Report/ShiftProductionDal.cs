@@ -13,7 +13,7 @@ namespace Warehouse.DAL.Report
             {
                 ReportDal sp = new ReportDal();
                 string sql = sp.ShiftProductionSql(workshop, begintime, endtime, station, workorder, type,mod);
-                var data_list = Extend.DynamicListFromSql(mesCs, sql);
+                var data_list = Extend.DynamicListFromSql(mesCs, sql, sp.Param);
                 return data_list.ToList();
             }
         }

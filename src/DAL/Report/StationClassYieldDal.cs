@@ -20,7 +20,7 @@ namespace Warehouse.DAL.Report
             {
                 ReportDal yt = new ReportDal();
                 string sql = yt.StationClassYieldSql(workshop, station, ytd, time);
-                var data_list = Extend.DynamicListFromSql(mesCs, sql);
+                var data_list = Extend.DynamicListFromSql(mesCs, sql, yt.Param);
                 return data_list.ToList();
             }
         }
@@ -36,7 +36,7 @@ namespace Warehouse.DAL.Report
             {
                 ReportDal yt = new ReportDal();
                 string sql = yt.StationTotalCapacitySql(workshop, station, ytd);
-                var data_list = Extend.DynamicListFromSql(mesCs, sql);
+                var data_list = Extend.DynamicListFromSql(mesCs, sql, yt.Param);
                 return data_list.ToList();
             }
         }

@@ -177,5 +177,59 @@ namespace Warehouse.DAL.ReturnStock
                 db.SaveChanges();
             }
         }
+
+        //按托盘查询库存: the pallet's latest stock-in record with its location
+        public List<dynamic> QueryStockInfoByPallet(string Pallet)
+        {
+            return new LCL.LCLMSDal().QueryStockInfoByPallet(Pallet);
+        }
+
+        //按柜号查询库存: the latest stock-in record of each pallet of the container, with the same
+        //columns as QueryStockInfoByPallet plus the container
+        public List<dynamic> QueryStockInfoByContainer(string Container)
+        {
+            using (whMSModel db = new whMSModel())
+            {
+                var sql = @"select b.id as stockinlogid,a.palletno,b.storagelocationid,b.createtime,c.locationname,b.status,b.storagelocationconditionid,a.containerno as container
+from wh.dbo.tcontainerpallet a
+inner join wh.dbo.tstockinlog b on b.id = (select max(id) from wh.dbo.tstockinlog d where d.palletno = a.palletno)
+left join wh.dbo.tstoragelocation c on c.id = b.storagelocationid
+where a.containerno = @container";
+                return db.DynamicListFromSql(sql, new Dictionary<string, object>() {
+                    { "container", Container } }).ToList();
+            }
+        }
+
+        //查询库位上的在库托盘 (status 2), with their container if they are loaded in one
+        public List<dynamic> QueryLocationInfo(int StockLocation)
+        {
+            using (whMSModel db = new whMSModel())
+            {
+                var sql = @"select b.id as stockinlogid,b.palletno,b.storagelocationid,b.createtime,c.locationname,b.status,b.storagelocationconditionid,a.containerno as container
+from wh.dbo.tstockinlog b
+left join wh.dbo.tcontainerpallet a on a.palletno = b.palletno
+left join wh.dbo.tstoragelocation c on c.id = b.storagelocationid
+where b.storagelocationid = @location and b.status = 2";
+                return db.DynamicListFromSql(sql, new Dictionary<string, object>() {
+                    { "location", StockLocation } }).ToList();
+            }
+        }
+
+        //整柜移库: moves each pallet of the container that is in stock (latest record status 2) as MovePallet does
+        public void MoveContainer(string Container, int NewLocation)
+        {
+            List<string> pallets;
+            using (whMSModel db = new whMSModel())
+            {
+                pallets = (from a in db.tcontainerpallets
+                           where a.containerno == Container
+                           && db.tstockinlogs.Where(b => b.palletno == a.palletno).OrderByDescending(b => b.id).Select(b => b.status).FirstOrDefault() == 2
+                           select a.palletno).ToList();
+            }
+            foreach (string pallet in pallets)
+            {
+                MovePallet(pallet, NewLocation);
+            }
+        }
     }
 }

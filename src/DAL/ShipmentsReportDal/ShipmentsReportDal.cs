@@ -5,7 +5,6 @@ using Warehouse.Models.mesModel;
 using System.Data.SqlClient;
 using Dapper;
 using Warehouse.Models.whMS;
-using Z.EntityFramework.Plus;
 using System.Web;
 
 

@@ -2,13 +2,9 @@ using System; //最基础库
 using System.Collections.Generic;
 using Dapper; //dapper
 using System.Linq;
-using Warehouse.Models.Returns;
 using Warehouse.Models;
 using Warehouse.Models.mesModel;
-using Warehouse.Models.whMesModel;
-using Warehouse.Models.whModel;
 using System.Web.Mvc;
-using Warehouse.Models.tableModel;
 using MySql.Data.MySqlClient;
 using System.Reflection; //动态加载（暂时没用到）
 
@@ -326,5 +322,27 @@ namespace Warehouse.DAL.TestDataDetail
 
         }
 
+        //衰减数据报表：实测值，列同 QueryData2 前 14 列，不作改动
+        public List<dynamic> QueryDataFake(string lot, string wo, string bt, string et, string workshop, string pallet_nbr, string sale_order, string containerno, string check_nbr)
+        {
+            using (var db = new mesModel())
+            {
+                var rd = new SelvaNor.DAL.ReportDal();
+                string sql = @"select ab.product_code, sm.power_grade, convert(varchar(100), iv.wks_visit_date, 120) as wks_visit_date, iv.wks_id, pg.containerno, bz.pallet_nbr,
+  iv.serial_nbr, iv.pmax, iv.isc, iv.voc, iv.ipm, iv.vpm, iv.ff, sm.current_grade
+  from mes_level2_iface.dbo.iv iv
+  inner join mes_main.dbo.assembly_status sm on iv.serial_nbr = sm.serial_nbr
+  inner join mes_main.dbo.wo_mfg wm on sm.workorder = wm.workorder
+  left join mes_main.dbo.assembly_basis ab on ab.serial_nbr = sm.serial_nbr
+  left join mes_main.dbo.pack_pallets bz on bz.pallet_nbr = sm.pallet_nbr
+  left join wh.dbo.tcontainerpallet pg on pg.palletno = bz.pallet_nbr
+  where 1=1" + rd.And("iv.wks_visit_date >= @bt", "bt", bt) + rd.And("iv.wks_visit_date <= @et", "et", et)
+                    + rd.And("wm.area_code like @workshop + '%'", "workshop", workshop) + rd.And("wm.workorder = @wo", "wo", wo) + rd.In("iv.serial_nbr", "lot", lot)
+                    + rd.And("bz.pallet_nbr = @pallet_nbr", "pallet_nbr", pallet_nbr) + rd.And("wm.sale_order = @sale_order", "sale_order", sale_order)
+                    + rd.And("pg.containerno = @containerno", "containerno", containerno) + rd.And("bz.check_nbr = @check_nbr", "check_nbr", check_nbr)
+                    + " order by right(bz.pallet_nbr, 2)";
+                return db.DynamicListFromSql(sql, rd.Param).ToList();
+            }
+        }
     }
 }

@@ -3,10 +3,7 @@ using System.Collections.Generic;
 using System.Linq;
 using Dapper;
 using NPOI.Util;
-using Warehouse.Models.mesModel.Material;
 using System.Data.SqlClient;
-using Warehouse.Models.mesModel.Message;
-using Warehouse.Models.mesModel.Package;
 using NPOI.XSSF.UserModel;
 using System.Data.Entity;
 

@@ -15,7 +15,7 @@ namespace Warehouse.DAL.YL
             {
                 ReportDal rlog = new ReportDal();
                 string sqlStr = rlog.QuerySql(wo, bt, et, text);
-                var enumModel = mesConn.DynamicListFromSql(sqlStr, null);
+                var enumModel = mesConn.DynamicListFromSql(sqlStr, rlog.Param);
                 return enumModel.ToList();
             }
         }

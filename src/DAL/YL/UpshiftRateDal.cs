@@ -15,7 +15,7 @@ namespace Warehouse.DAL.YL
             {
                 ReportDal rlog = new ReportDal();
                 string sqlStr = rlog.UpshiftSql(wo, bt, et);
-                var enumModel = mesConn.DynamicListFromSql(sqlStr, null);
+                var enumModel = mesConn.DynamicListFromSql(sqlStr, rlog.Param);
                 return enumModel.ToList();
             }
         }

@@ -103,7 +103,7 @@ order by RIGHT(FA.process_code,2)		";
                 string sql = string.Empty;
                 SelvaNor.DAL.ReportDal reportdal = new SelvaNor.DAL.ReportDal();
                 sql = reportdal.ProduincSql(workshop, workorder, saleorder, bt, et, @field);
-                var data = Extend.DynamicListFromSql(mesDb, sql, null);
+                var data = Extend.DynamicListFromSql(mesDb, sql, reportdal.Param);
                 return data.ToList();
 
             }

@@ -84,6 +84,13 @@ Namespace My.Resources
             End Get
         End Property
         
+        Friend ReadOnly Property mitalinbalkLongPlain() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("mitalinbalkLongPlain", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
         Friend ReadOnly Property login() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("login", resourceCulture)

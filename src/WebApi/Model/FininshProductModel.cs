@@ -1,4 +1,3 @@
-using static Warehouse.Common.Enum;
 using System.ComponentModel.DataAnnotations;
 using System;
 

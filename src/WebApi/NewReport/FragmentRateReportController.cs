@@ -28,7 +28,7 @@ namespace Warehouse.WebApi.NewReport
             //获取开始日期到结束日期
             string startAddress = currentDate.ToString();
             string endAddress = currentDate.AddMonths(1).ToString();
-            DataTable dt1 = dbhelp.ExecuteDataTable(report.FragmentRateReportSql(startAddress, endAddress, workshop));
+            DataTable dt1 = dbhelp.ExecuteDataTable(report.FragmentRateReportSql(startAddress, endAddress, workshop), report.DbParam());
             DataTable dt3 = new DataTable();
             DataTable dt2 = dt1.Copy();
             //增加变量备用，结算周数

@@ -1,11 +1,9 @@
 using Warehouse.DAL.Report;
-using Warehouse.Model;
 using Newtonsoft.Json;
 using System.Collections.Generic;
 using System.Linq;
 using System.Net.Http;
 using System.Web.Http;
-using Warehouse.WebApi.Util;
 
 namespace Warehouse.WebApi.Report
 {

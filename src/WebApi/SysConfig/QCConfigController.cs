@@ -2,8 +2,6 @@ using System.Web.Http;
 using Warehouse.Code;
 using Warehouse.DAL.SysConfig;
 using Warehouse.Models.whMS;
-using Warehouse.WebApi.Codeing;
-using Warehouse.WebApi.Models;
 
 namespace Warehouse.WebApi.SysConfig
 {

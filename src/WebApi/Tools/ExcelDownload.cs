@@ -56,7 +56,7 @@ namespace Warehouse.WebApi.Tools
                 }
                 // Only twelve columns are filled per record, while the header has many more
                 // titles, so the remaining header columns stay empty in data rows.
-                foreach (var item in model.DownloadDataList.ToList())
+                foreach (dynamic item in model.DownloadDataList.ToList())
                 {
                     // 基准行+1为寻址行
                     int FixedRowIndex = sheet1.LastRowNum + 1;

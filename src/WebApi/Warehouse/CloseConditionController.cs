@@ -5,8 +5,6 @@ using System.Linq;
 using System.Web.Http;
 using System.Web.Mvc.Filters;
 using Warehouse.DAL.CloseCondition;
-using Warehouse.DAL.Common;
-using Warehouse.WebApi.Controllers;
 using Warehouse.WebApi.Model;
 
 namespace Warehouse.WebApi.Warehouse

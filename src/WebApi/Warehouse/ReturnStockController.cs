@@ -11,7 +11,6 @@ using Warehouse.DAL.LCL;
 using Warehouse.DAL.ReturnStock;
 using Warehouse.DAL.StockIn;
 using Warehouse.Models.whMS;
-using Warehouse.Models.db;
 using Newtonsoft.Json;
 using System.Web;
 

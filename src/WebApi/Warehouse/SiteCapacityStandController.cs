@@ -6,7 +6,6 @@ using System.Web.UI.WebControls;
 using System.Data.SqlClient;
 using System.Data.Sql;
 using System.Data.Entity;
-using Warehouse.DAL.Fitting;
 using Warehouse.DAL.SiteCapacityStand;
 
 namespace Warehouse.WebApi.Warehouse

@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.Net.Http;
 using System.Web.Http;
 
-using Warehouse.Common;
 using Warehouse.DAL.WarehouseReport;
 using Warehouse.WebApi;
 using MySql.Data.MySqlClient;

@@ -1,12 +1,10 @@
 using Warehouse.DAL.YL;
-using Warehouse.WebApi.Base;
 using System;
 using System.Collections.Generic;
 using System.Data.Common;
 using System.Dynamic;
 using System.Net.Http;
 using System.Web.Http;
-using Warehouse.Entity.YL;
 
 namespace Warehouse.WebApi.YL
 {

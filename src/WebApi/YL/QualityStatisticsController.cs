@@ -1,11 +1,9 @@
 using Warehouse.DAL.YL;
-using Warehouse.WebApi.Base;
 using System.Collections.Generic;
 using System.Data.Common;
 using System.Dynamic;
 using System.Net.Http;
 using System.Web.Http;
-using Warehouse.Entity.YL;
 
 namespace Warehouse.WebApi.YL
 {

@@ -1,5 +1,4 @@
 using Dapper;
-using SelvaNor.WebApi.Common;
 using Newtonsoft.Json;
 using System.Collections.Generic;
 using System.Web;

@@ -6,11 +6,7 @@ using System.Net.Http;
 using System.Text.RegularExpressions;
 using System.Web;
 using System.Web.Http;
-using Warehouse.DAL.Comon;
-using Warehouse.DAL.MasterData;
 using Warehouse.DAL.OBAdetain;
-using Warehouse.Models.Common;
-using Z.EntityFramework.Plus;
 
 namespace Warehouse.WebApi.Warehouse.OBAdetain
 {
@@ -54,7 +50,7 @@ namespace Warehouse.WebApi.Warehouse.OBAdetain
             string container = para.container;
             if (para.palletLot != "") // 托盘 == 托盘号
             {
-                var data0 = DT.PallerDetain(palletNo, container, "");
+                dynamic data0 = DT.PallerDetain(palletNo, container, "");
                 if (data0.Count == 0)
                 {
                     return Json(new { status = "fail", msg = "托盘号 " + palletNo + " 不存在或已被删除" });
@@ -113,7 +109,7 @@ namespace Warehouse.WebApi.Warehouse.OBAdetain
                     foreach (string palletno in palletnos)
                     {
                         string pallet = "'" + palletno + "'";
-                        var data0 = DT.PallerDetain(pallet, container, "");
+                        dynamic data0 = DT.PallerDetain(pallet, container, "");
                         if (data0.Count == 0)
                         {
                             notExists.Add(palletno); // 不存在的托盘号 notExists = [naaaa1,naaaa2,naaaa3]
@@ -185,7 +181,7 @@ namespace Warehouse.WebApi.Warehouse.OBAdetain
             string endTime = para.endTime;
             if (para.palletLot != "") // 托盘不为空 == 托盘扣留释放
             {
-                var data0 = DT.PallerDetain(palletNos, container, "");
+                dynamic data0 = DT.PallerDetain(palletNos, container, "");
                 if (data0.Count == 0)
                 {
                     return Json(new { status = "fail", msg = "托盘号 " + palletNos + " 不存在或已被删除" });
@@ -224,7 +220,7 @@ namespace Warehouse.WebApi.Warehouse.OBAdetain
                 }
                 else // 两个都为空的情况 = 根据时间段释放托盘
                 {
-                    var data = DT.SearchTime(beginTime, endTime);
+                    dynamic data = DT.SearchTime(beginTime, endTime);
                     if (data.Count == 0)
                     {
                         return Json(new { status = "fail", msg = beginTime + "～" + endTime + "时间段内未进行托盘扣留" });
@@ -270,7 +266,7 @@ namespace Warehouse.WebApi.Warehouse.OBAdetain
                     foreach (string palletno in palletnos)
                     {
                         string pallet = "'" + palletno + "'";
-                        var data0 = DT.PallerDetain(pallet, container, "");
+                        dynamic data0 = DT.PallerDetain(pallet, container, "");
                         if (data0.Count == 0)
                         {
                             notExists.Add(palletno); // 托盘不存在
@@ -342,8 +338,8 @@ namespace Warehouse.WebApi.Warehouse.OBAdetain
                 {
                     
                     DT.DetainPallet(pallet); // 修改托盘状态（托盘扣留）
-                    var data = DT.searchInfo(pallet); // 安托盘获取信息
-                    var data2 = DT.searchAmount(pallet); // 按托盘查询数量
+                    dynamic data = DT.searchInfo(pallet); // 安托盘获取信息
+                    dynamic data2 = DT.searchAmount(pallet); // 按托盘查询数量
                     data[0].detainer = HttpContext.Current.Request.Cookies["userid"].Value;
                     data[0].detaintime = det_time;
                     data[0].detain_order = data2[0].counts + 1;

@@ -33,7 +33,7 @@ namespace Warehouse.WebApi.Warehouse.ProductionPlan
             dayMonth.Add(time.ToString());
 
 
-            object result = DT.InsertDayProductionPlan(DT, dayMonth);
+            object result = DT.InsertDayProductionPlan(dayMonth);
             return Json(new aj<string>("success"));
         }
         [Route("NightProductionPlan")]
@@ -45,7 +45,7 @@ namespace Warehouse.WebApi.Warehouse.ProductionPlan
             nightMonth.Add(HttpContext.Current.Request.Cookies["userid"].Value);
             nightMonth.Add(time.ToString());
 
-            object result = DT.InsertNightProductionPlan(DT, nightMonth);
+            object result = DT.InsertNightProductionPlan(nightMonth);
             return Json(new aj<string>("success"));
         }
 
