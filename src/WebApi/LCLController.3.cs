@@ -31,15 +31,15 @@ namespace Warehouse.WebApi
                 list.Add(new
                 {
                     container = data.container.ToString(),
-                    palletno = data.palletno.ToString(),
-                    powergrade = data.powergrade.ToString(),
+                    palletno = data.pallet_nbr.ToString(),
+                    powergrade = data.power_grade.ToString(),
                     igrade = data.igrade.ToString(),
                     cellqty = data.cellqty.ToString(),
                     bartype = data.bartype.ToString(),
                     modulespec = data.modulespec.ToString(),
-                    finalgrade = data.finalgrade.ToString(),
-                    color = data.color.ToString(),
-                    color1 = data.color.ToString(),
+                    finalgrade = data.final_grade.ToString(),
+                    color = data.mod_color.ToString(),
+                    color1 = data.mod_color.ToString(),
                     lcltime = data.lcltime.ToString()
                 });
             }

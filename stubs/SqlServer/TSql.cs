@@ -43,6 +43,7 @@ namespace SqlServer
             s = Regex.Replace(s, @"^(\s*INSERT INTO .*?\bVALUES\s*\(.*?\))\s*SELECT\s+(.*?)\s+FROM\s.*?@@ROWCOUNT\s*>\s*0.*$", m => m.Groups[1].Value + " RETURNING " + Regex.Replace(m.Groups[2].Value, @"\w+\.", ""), I);
             s = Regex.Replace(s, @"^\s*exec(?:ute)?\s*([\w\.]+)(.*)$", m => "SELECT * FROM " + m.Groups[1].Value + "(" +
                 string.Join(", ", Split(m.Groups[2].Value).Where(a => a.Trim() != "").Select(a => Regex.Replace(a, @"^\s*@(\w+)\s*=", "$1 =>"))) + ")", I);
+            s = Apply(s);
             s = ForXml(s);
             s = IfElse(s);
             s = Top(s, "LIMIT");
@@ -164,6 +165,22 @@ namespace SqlServer
                 string n = m.Groups[3].Success ? m.Groups[3].Value : m.Groups[4].Value;
                 s = s.Substring(0, end).TrimEnd() + " " + limit + " " + n + " " + s.Substring(end);
                 s = s.Substring(0, m.Index) + "SELECT " + m.Groups[1].Value + s.Substring(m.Index + m.Length);
+            }
+            return s;
+        }
+
+        // EF's CROSS APPLY (q) AS a -> CROSS JOIN LATERAL (q) AS a; OUTER APPLY (q) AS a -> LEFT JOIN LATERAL (q) AS a ON true.
+        static string Apply(string s)
+        {
+            Match m;
+            while ((m = Regex.Match(s, @"\b(cross|outer)\s+apply\s*\(", I)).Success)
+            {
+                bool outer = m.Groups[1].Value.ToLowerInvariant() == "outer";
+                int close = Close(s, m.Index + m.Length - 1);
+                var alias = Regex.Match(s.Substring(close + 1), @"^\s*as\s+(""[^""]+""|\w+)", I);
+                int end = close + 1 + alias.Length;
+                s = s.Substring(0, m.Index) + (outer ? "LEFT JOIN LATERAL (" : "CROSS JOIN LATERAL (") + s.Substring(m.Index + m.Length, end - m.Index - m.Length)
+                    + (outer ? " ON true" : "") + s.Substring(end);
             }
             return s;
         }

@@ -55,6 +55,7 @@ namespace Warehouse.DAL.Shipment
                         storagelocationid=item.storagelocationid
                     });
                 }
+                _whModel.ChangeTracker.DetectChanges();
                 _whModel.Configuration.AutoDetectChangesEnabled = false;
                 _whModel.tstockoutlogs.AddRange(tstockoutlog);
                 StockIdStr = StockIdStr.Remove(StockIdStr.Length - 1, 1);

@@ -14,7 +14,7 @@ using Warehouse.WebApi.Model;
 namespace Warehouse.WebApi.Tools
 {
     [RoutePrefix("api/download")]
-    public class ExcelDownload : BaseController
+    public class ExcelDownloadController : BaseController
     {
         /// <summary>
         /// 导出最终功率测试报表
