@@ -237,7 +237,7 @@ Public Class FrmAusgang
             End If
             ' OleDb binds '?' placeholders by position, not by name. The AddWithValue calls must
             ' stay in the same order as this column list.
-            sqlStr = "Insert into ausgang(ArtikelID, KundenID, projektID,  AusgangDatum, Anzahl, EinzelVerkaufPreis) values (?, ?, ?, ?, ?, ?)"
+            sqlStr = "Insert into ausgang(ArtikelID, KundenID, projektID,  AusgangDatum, Anzahl, EinzelVerkaufPreis, AusgangBemerkung) values (?, ?, ?, ?, ?, ?, ?)"
 
             globalCommand.CommandText = sqlStr
             ' Clears parameters left over from any earlier use of the shared command.
@@ -248,6 +248,7 @@ Public Class FrmAusgang
             globalCommand.Parameters.AddWithValue("@AusgangDatum", datum)
             globalCommand.Parameters.AddWithValue("@Anzahl", anzahl)
             globalCommand.Parameters.AddWithValue("@EinzelVerkaufPreis", vkpries)
+            globalCommand.Parameters.AddWithValue("@AusgangBemerkung", bem)
             globalCommand.ExecuteNonQuery()
             globalCommand.Parameters.Clear()
 

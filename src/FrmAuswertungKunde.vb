@@ -52,9 +52,9 @@ Public Class FrmAuswertungKunde
                 sqlStr = "SELECT kundenID, ProjektID, GesamtVerkauftAnzahl , einkaufPreis, VerkauftPreis, Gewinn from SummaryKundeProjektGewinn " & IIf(Trim(selectClause) = "", "", " where " & selectClause)
             End If
 
-            ' The table is emptied first because Fill adds rows to an existing table, so Rows(0)
-            ' could otherwise still hold the previous selection's totals.
-            clearTable("TblSummaryKundeProjektGewinn")
+            ' The table is dropped first: Fill adds rows to an existing table, and the two queries
+            ' give ProjektID different types ('Alle' or a number).
+            If globalDataset.Tables.Contains("TblSummaryKundeProjektGewinn") Then globalDataset.Tables.Remove("TblSummaryKundeProjektGewinn")
             globalDataAdapter.SelectCommand.CommandText = sqlStr
             globalDataAdapter.Fill(globalDataset, "TblSummaryKundeProjektGewinn")
             ' Only the first returned row is displayed.

@@ -152,6 +152,10 @@ Public Class FrmKunde
         End If
     End Sub
 
+    Private Sub cmdRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRefresh.Click
+        showData()
+    End Sub
+
     Private Sub cmdZurück_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdZurück.Click
         FullSizeForm()
     End Sub

@@ -25,7 +25,7 @@ Public Class FrmLagerOrtStand
         For cbocounter = 0 To n - 1
             Dim cboactitem As String = ""
             cboactitem = cboactitem & "[" & globalDataset.Tables("TblArtikel").Rows(cbocounter)("ArtikelID").ToString & "] "
-            cboactitem = cboactitem & " " & globalDataset.Tables("TblArtikel").Rows(cbocounter)("ArtikelNummer").ToString
+            cboactitem = cboactitem & " " & globalDataset.Tables("TblArtikel").Rows(cbocounter)("ArtikelNr").ToString
             cboactitem = cboactitem & " " & globalDataset.Tables("TblArtikel").Rows(cbocounter)("ArtikelName").ToString
             cboArtikel.Items.Add(cboactitem)
         Next

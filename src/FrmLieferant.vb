@@ -85,6 +85,7 @@ Public Class FrmLieferant
         FrmLieferantUpdate.txtLieferantBemerkung.Text = dgLieferant.SelectedRows(0).Cells("LieferantBemerkung").Value.ToString
         FrmLieferantUpdate.calledfrom = Me
         FrmLieferantUpdate.ShowDialog()
+        showData()
     End Sub
 
     Private Sub cmdDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDelete.Click

@@ -89,6 +89,7 @@ Public Class frmArtikel
         FrmArtikelUpdate.txtArtikelBeschreibung.Text = dgArtikel.SelectedRows(0).Cells("ArtikelBeschreibung").Value.ToString
         FrmArtikelUpdate.calledFrom = Me
         FrmArtikelUpdate.ShowDialog()
+        showData()
     End Sub
     Private Sub cmdDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDelete.Click
 

@@ -8,7 +8,8 @@ Public Class FrmEingang
     Dim eingangIDToEdit As String
     Dim oldDatum, oldAnzahl, oldEinzelPreis, oldBeschreibung, oldRemaining As String
     Dim all0Current1 As Boolean
-    Dim differenceAnzahlNewMinusOld, differenceEinzelpreisNewMinusOld, differenceDatumNewMinusOld As Integer
+    Dim differenceAnzahlNewMinusOld, differenceDatumNewMinusOld As Integer
+    Dim differenceEinzelpreisNewMinusOld As Double
 
 
 
@@ -189,7 +190,7 @@ Public Class FrmEingang
             End If
 
             If (Not (differenceEinzelpreisNewMinusOld = 0)) And Gen > 0 Then
-                sqlStr = "Insert into Eingang(ArtikelID, LieferantID, HerstellerID, LagerortID, LieferungDatum, Anzahl, Restliche,EinzelPreis, Beschreibung, EingangIDUpdated, currentSession) values (" & c & "," & k & "," & h & "," & j & ",'" & tDatum & "'," & Gen & ", 0 ," & differenceEinzelpreisNewMinusOld * -1 & ",'" & d & "'," & eingangIDToEdit & ", True)"
+                sqlStr = "Insert into Eingang(ArtikelID, LieferantID, HerstellerID, LagerortID, LieferungDatum, Anzahl, Restliche,EinzelPreis, Beschreibung, EingangIDUpdated, currentSession) values (" & c & "," & k & "," & h & "," & IIf(Len(Trim(j)) > 0, j, "Null") & ",'" & tDatum & "'," & Gen & ", 0 ," & differenceEinzelpreisNewMinusOld * -1 & ",'" & d & "'," & eingangIDToEdit & ", True)"
                 globalCommand.Connection = globalConnection
                 globalCommand.CommandText = sqlStr
                 globalCommand.ExecuteNonQuery()

@@ -13,10 +13,9 @@ namespace Warehouse.WebApi
         //各工位在制批
         [Route("api/EveryStationLotInfo/Station_capacity")]
         [HttpPost]
-        public IHttpActionResult Station_capacity(dynamic para)
+        public IHttpActionResult Station_capacity(Model.StationLotInfoModel para)
         {
-            // The whole dynamic body is handed to the DAL untouched, so which fields matter is
-            // decided there.
+            // The body binds to StationLotInfoModel, whose fields and checkEmpty() the DAL reads.
             var list = YBSAE.Station_capacity(para);
             return Json(list);
         }//End of the Station_capacity

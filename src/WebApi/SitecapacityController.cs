@@ -20,7 +20,7 @@ namespace Warehouse.WebApi
         /// Static, so one DbUtility built from the "mesConn" connection string is shared by every
         /// request on this controller.
         /// </summary>
-        static DbUtility dbhelp = new DbUtility(ConfigurationManager.ConnectionStrings["mesConn"].ToString(), DbProviderType.MySql);
+        static DbUtility dbhelp = new DbUtility(ConfigurationManager.ConnectionStrings["mesConn"].ToString(), DbProviderType.SqlServer);
         global::Warehouse.DAL.Sitecapacity.Sitecapacity scp = new global::Warehouse.DAL.Sitecapacity.Sitecapacity();
 
         [Route("QueryQCInfo"), HttpPost]

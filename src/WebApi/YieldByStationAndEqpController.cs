@@ -11,10 +11,9 @@ namespace Warehouse.WebApi
         private YieldByStationAndEqp YBSAE = new YieldByStationAndEqp();
         [Route("api/YieldByStationAndEqp/Station_capacity")]
         [HttpPost]
-        public IHttpActionResult Station_capacity(dynamic para)
+        public IHttpActionResult Station_capacity(Model.StationLotInfoModel para)
         {
-            // The posted body is bound as dynamic, so field names are only checked inside
-            // Station_capacity, not at binding.
+            // The body binds to StationLotInfoModel, whose fields and checkEmpty() Station_capacity reads.
             dynamic a = YBSAE.Station_capacity(para );
             return Json(a);
         }

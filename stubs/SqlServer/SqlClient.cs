@@ -28,9 +28,12 @@ namespace SqlServer
             DbProviderFactories.GetFactoryClasses();
             var table = (DataTable)typeof(DbProviderFactories).GetField("_providerTable", BindingFlags.Static | BindingFlags.NonPublic).GetValue(null);
             DataColumn column = table.Columns["AssemblyQualifiedName"];
-            column.ReadOnly = false;
-            table.Rows.Find("System.Data.SqlClient")[column] = typeof(PgFactory).AssemblyQualifiedName;
-            column.ReadOnly = true;
+            lock (table)  // test classes starting side by side register at once
+            {
+                column.ReadOnly = false;
+                table.Rows.Find("System.Data.SqlClient")[column] = typeof(PgFactory).AssemblyQualifiedName;
+                column.ReadOnly = true;
+            }
         }
     }
 
@@ -159,7 +162,7 @@ namespace SqlServer
         {
             if (!Regex.IsMatch(CommandText, @"\bexec\s*\(\s*@", RegexOptions.IgnoreCase)) return CommandText;
             Dictionary<string, string> n;
-            return TSql.Batch(CommandText, q => { object v = Ready(q, out n).ExecuteScalar(); return v is DBNull ? null : v.ToString(); }, q => Ready(q, out n).ExecuteNonQuery());
+            return TSql.Batch(CommandText, q => { object v = Ready(q, out n).ExecuteScalar(); return v == null || v is DBNull ? null : v.ToString(); }, q => Ready(q, out n).ExecuteNonQuery());
         }
 
         public override int ExecuteNonQuery() { Dictionary<string, string> n; return Ready(Text(), out n).ExecuteNonQuery(); }
@@ -169,7 +172,14 @@ namespace SqlServer
         protected override DbDataReader ExecuteDbDataReader(CommandBehavior behavior)
         {
             Dictionary<string, string> names;
-            var reader = Ready(Text(), out names).ExecuteReader(behavior);
+            string text = Text();
+            NpgsqlDataReader reader;
+            try { reader = Ready(text, out names).ExecuteReader(behavior); }
+            catch (PostgresException e) when ((e.SqlState == "22007" || e.SqlState == "22P02") && e.MessageText.EndsWith(": \"\"") && Regex.IsMatch(text, @"\bunion\b", RegexOptions.IgnoreCase))
+            {
+                if (connection.State != ConnectionState.Open) connection.Open();  // a failed reader closes a CloseConnection command's connection
+                reader = Ready(TSql.BlankToNull(text), out names).ExecuteReader(behavior);
+            }
             return new PgReader(reader, names);
         }
     }

@@ -31,6 +31,8 @@ namespace SqlServer
             names = Names(sql);
             var lits = new List<string>();
             string s = Protect(sql, lits, false);
+            // A number glued to a keyword (where 1=1and ...) is two tokens in T-SQL.
+            s = Regex.Replace(s, @"(""[^""]*"")|(?<![\w.])\d+(\.\d+)?(?=[A-Za-z_])", m => m.Groups[1].Success ? m.Value : m.Value + " ");
             s = Regex.Replace(s, @"\bif\s+exists\s*\([^()]*object_id\s*\([^()]*\)[^()]*\)\s*(begin\s+)?drop\s+table\s+#(\w+)(\s+end\b)?", "; DROP TABLE IF EXISTS tmp_$2;", I);
             bool batch = s.Contains("#");
             s = Regex.Replace(s, @"\binto\s+#(\w+)", "INTO TEMP tmp_$1", I);
@@ -283,11 +285,23 @@ namespace SqlServer
             return exec;
         }
 
+        /// <summary>
+        /// A select item '' in a UNION that SQL Server converts to the other rows' type (datetime, int): PostgreSQL
+        /// refuses '' there, so the caller runs the text again with those items NULL.
+        /// </summary>
+        public static string BlankToNull(string sql)
+        {
+            var lits = new List<string>();
+            string s = Regex.Replace(Protect(sql, lits, false), @"(?<=(\bselect|,)\s*)" + Lit + @"(?=\s*(,|\bfrom\b|\bunion\b|\bas\b|[\p{L}_""]))",
+                m => lits[int.Parse(m.Value.Trim('\u0001'))] == "''" ? "NULL" : m.Value, I);
+            return Restore(s, lits);
+        }
+
         // The spelling of each name in the text: an alias after AS first, else the first time it is seen.
         static Dictionary<string, string> Names(string sql)
         {
             var names = new Dictionary<string, string>();
-            foreach (Match m in Regex.Matches(sql, @"(\bas\s+)?(?:\[([^\]]+)\]|""([^""]+)""|'([^']+)'|([\p{L}_][\p{L}\p{N}_]*))", RegexOptions.IgnoreCase))
+            foreach (Match m in Regex.Matches(sql, @"(\bas\s+)?(?:\[([^\]]+)\]|""([^""]+)""|'((?:[^']|'')*)'|([\p{L}_][\p{L}\p{N}_]*))", RegexOptions.IgnoreCase))
             {
                 string n = m.Groups[2].Success ? m.Groups[2].Value : m.Groups[3].Success ? m.Groups[3].Value : m.Groups[4].Success ? m.Groups[4].Value : m.Groups[5].Value;
                 string k = n.ToLowerInvariant();

@@ -12,7 +12,7 @@ namespace Warehouse.DAL.AppDal
             {
                 var dalModuleCheckSql = new ModuleInfoCheckDal();
                 string sql =  dalModuleCheckSql.SeachModuleSql(serial);
-                var data = ctx.DynamicListFromSql(sql, null);
+                var data = ctx.DynamicListFromSql(sql, new { serial });
                 return data.ToList();
             }
                
@@ -24,7 +24,7 @@ namespace Warehouse.DAL.AppDal
             {
                 var dalModuleCheckSql = new ModuleInfoCheckDal();
                 string sql = dalModuleCheckSql.SeachModuleTwoSql(serial);
-                var data = ctx.DynamicListFromSql(sql, null);
+                var data = ctx.DynamicListFromSql(sql, new { serial });
                 return data.ToList();
             }
 
@@ -36,9 +36,9 @@ namespace Warehouse.DAL.AppDal
             {
                 var dalModuleCheckSql = new ModuleInfoCheckDal();
                 string sql = dalModuleCheckSql.HoldsSql(serial);
-                var data = ctx.DynamicListFromSql(sql, null);
+                var data = ctx.DynamicListFromSql(sql, new { serial });
                 sql = dalModuleCheckSql.HoldsQcSql(info);
-                data = ctx.DynamicListFromSql(sql, null);
+                data = ctx.DynamicListFromSql(sql, (Dictionary<string, object>)info.ToObject<Dictionary<string, object>>());
                 return data.ToList();
             }
 
@@ -62,7 +62,7 @@ namespace Warehouse.DAL.AppDal
             {
                 var dalModuleCheckSql = new ModuleInfoCheckDal();
                 string sql = dalModuleCheckSql.searchSmallBadSql(BigBad);
-                var data = ctx.DynamicListFromSql(sql, null);
+                var data = ctx.DynamicListFromSql(sql, new { BigBad });
                 return data.ToList();
             }
 
@@ -74,7 +74,7 @@ namespace Warehouse.DAL.AppDal
             {
                 var dalModuleCheckSql = new ModuleInfoCheckDal();
                 string sql = dalModuleCheckSql.addBadnesssSql(defectInfo);
-                var data = ctx.DynamicListFromSql(sql, null);
+                var data = ctx.DynamicListFromSql(sql, (Dictionary<string, object>)defectInfo.ToObject<Dictionary<string, object>>());
                 return data.ToList();
             }
 

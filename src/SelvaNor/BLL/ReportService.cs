@@ -94,7 +94,8 @@ namespace SelvaNor.BLL
             Table(new MaterialTraceabilityDal().MaterialTraceability(N(lot_nbr), N(orig_batch_nbr), N(serial_nbr), N(bt), N(et), N(wks_desc), N(area_code)), 14);
         public DataTable FinalTestRoomDataDT(string workorder, string workshop, string bt, string et) => Table(new FinalTestRoomDataDal().FinalTestRoomData(N(bt), N(et), N(workshop), N(workorder)), 6);
         public DataTable WorkLotDT(string begintime, string endtime, string workorder, string workshop, string sale_order) => Table(new WorkLotDal().WorkLot(N(begintime), N(endtime), N(workshop), N(sale_order), InList(workorder)), 11);
-        public DataTable BarCodeAndQualityRateDT(string workorder, string sale_order, string station) => Table(new BarCodeAndQualityRateDal().BarCodeAndQualityRate(N(sale_order), N(workorder), N(station)), 14);
+        public DataTable BarCodeAndQualityRateDT(string workorder, string sale_order, string station) => Table(new BarCodeAndQualityRateDal().BarCodeAndQualityRate(N(sale_order), N(workorder), N(station)), 14,
+            "workshop sale_order customer workorder plan_qty sn_qty station_qty good_rate Column1 Column2 Column3 Column4 Column5 scrap");
         public DataTable BatchRateDT(string workshop, string workorder, string sale_order) => Table(new BatchRateDal().BatchRate(N(sale_order), N(workorder), N(workshop)), 22);
         public DataTable PopoutDataDT(string workshop, string workorder, string field) => Table(new PopoutdataDal().Popoutdata(N(workshop), N(workorder), N(field)), 5);
         public DataTable ProduincStationDT(string bt, string et, string workshop, string station, string workorder, string saleorder, string field, string worktime) =>

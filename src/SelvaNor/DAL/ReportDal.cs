@@ -122,7 +122,7 @@ namespace SelvaNor.DAL
         {
             return @"select pp.pallet_nbr, tcp.containerno, ast.serial_nbr, ast.workorder, ast.power_grade, ast.current_grade, ast.product_code, ast.el_grade, ast.exterior_grade,
   convert(varchar(100), pp.pack_date, 120) pack_date, cpp.descriptions power_group, '是' instock, dst.descriptions shift_type,
-  iv.pmax, iv.voc, iv.isc, iv.ff, iv.vpm, iv.ipm, iv.rs, iv.rsh, iv.rsh rsh2, iv.eff, iv.env_temp, iv.surf_temp, iv.temp, iv.ivfile_path,
+  iv.pmax, iv.voc, iv.isc, iv.ff, iv.vpm, iv.ipm, iv.rs, iv.rsh, iv.eff, iv.env_temp, iv.surf_temp, iv.temp, iv.ivfile_path,
   ast.pack_seq, pp.check_nbr, ms.descriptions cell_supplier, eff.attr_value cell_eff, uop.attr_value cell_uop,
   cast(iv.pmax / nullif(cast(cp.cell_qty as float) * cast(replace(uop.attr_value, 'W', '') as float), 0) as numeric(18,4)) fff,
   ab.eva_supplier_code, cmeva.eva_thickness, ab.eva_lot_nbr, ab.bks_supplier_code, cmbks.bks_thickness, ab.bks_lot_nbr,
@@ -379,22 +379,22 @@ namespace SelvaNor.DAL
 
         public string ProduincSql(string workshop, string workorder, string saleorder, string station, string bt, string et, string field, string worktime)
         {
-            return Produinc(Wks, workshop, workorder, saleorder, station, null, bt, et, field, worktime);
+            return Produinc(Wks2, workshop, workorder, saleorder, station, null, bt, et, field, worktime);
         }
 
         public string ProduincSqlnew(string workshop, string workorder, string saleorder, string station, string bt, string et, string field)
         {
-            return Produinc(Wks, workshop, workorder, saleorder, station, null, bt, et, field, null);
+            return Produinc(Wks2, workshop, workorder, saleorder, station, null, bt, et, field, null);
         }
 
         public string ProduincSql2(string workshop, string workorder, string saleorder, string station, string wksid, string bt, string et, string field, string worktime)
         {
-            return Produinc(Wks2, workshop, workorder, saleorder, station, wksid, bt, et, field, worktime);
+            return Produinc(Wks, workshop, workorder, saleorder, station, wksid, bt, et, field, worktime);
         }
 
         public string ProduincSql2new(string workshop, string workorder, string saleorder, string station, string wksid, string bt, string et, string field)
         {
-            return Produinc(Wks2, workshop, workorder, saleorder, station, wksid, bt, et, field, null);
+            return Produinc(Wks, workshop, workorder, saleorder, station, wksid, bt, et, field, null);
         }
 
         //WIP 统计展开：field 为所点行的工序

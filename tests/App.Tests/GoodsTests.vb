@@ -1,0 +1,107 @@
+Namespace Warehouse
+''' <summary>
+''' V5, V8, V11, V15: receipts, goods issue, placement and compensation, and the stock, price
+''' correction and duplicate rules they rest on.
+''' </summary>
+Public Class GoodsTests
+
+    <Fact>
+    Public Sub EingangBooksDeletesRefusesRepeatsAndEndsTheSessionOnClose()
+        MasterData("V5")
+        Dim artikelID As String = Value("select ArtikelID from Artikel where ArtikelNr = 'V5'")
+        Using form As New FrmEingang
+            form.Show()
+            Assert.Equal("Bitte geben Sie der anzahl numerisch ein", FillReceipt(form, "V5", "zehn", "2.5", "V5 a", True))
+            Assert.Equal("", FillReceipt(form, "V5", "10", "2.5", "V5 a", True))
+            Assert.Equal("", FillReceipt(form, "V5", "7", "1", "V5 b", False))
+            Assert.StartsWith("ACHTUNG: Doppelbuchung !", FillReceipt(form, "V5", "10", "2.5", "V5 c", True, DialogResult.No))
+            Assert.True(RowExists("Eingang", "ArtikelID = " & artikelID & " and Anzahl = 10 and Restliche = 10 and EinzelPreis = 2.5 and LieferungDatum = #05/03/2024# and CurrentSession = True and LagerOrtID is not null"))
+            form.optAktuelleEintragen.Checked = True
+            Assert.Equal(2, GridRows(form.dgEingang, "ArtikelNr", "V5").Length)
+            SelectRow(form.dgEingang, "Beschreibung", "V5 b")
+            Click(form.cmdDelete, DialogResult.Yes)
+            Assert.Equal("V5 a", Value("select Beschreibung from Eingang where ArtikelID = " & artikelID))
+        End Using
+        Assert.False(RowExists("Eingang", "CurrentSession = True"))
+    End Sub
+
+    <Fact>
+    Public Sub AusgangBooksTheBasketWithItsRemarkAndRefusesTheSameIssueTwice()
+        MasterData("V8")
+        Dim lot As String = Receive("V8", "10", "2.5", "V8 a")
+        Assert.Equal("Die daten sind gespeichert", Issue("V8", "V8-P1", "Baustelle 1", {lot, "4", "5"}))
+        Assert.True(RowExists("AusgangDescriptive", "ArtikelNr = 'V8' and KundenNummer = 'V8' and ProjektName = 'V8-P1' and Anzahl = 4 and EinzelVerkaufPreis = 5 and AusgangBemerkung = 'Baustelle 1' and AusgangDatum = #01/04/2024#"))
+        Assert.Equal("6", Value("select Restliche from Eingang where EingangID = " & lot))
+        Assert.Contains("existiert bereit", Issue("V8", "V8-P1", "Baustelle 1", {lot, "4", "5"}))
+        Assert.Equal(1, Rows("select * from AusgangDescriptive where ArtikelNr = 'V8'").Count)
+        Assert.Equal("6", Value("select Restliche from Eingang where EingangID = " & lot))
+    End Sub
+
+    <Fact>
+    Public Sub StockLeftAfterAnIssueCountsEveryBasketRowOfTheLotAndNoMore()
+        MasterData("R1")
+        Dim lot1 As String = Receive("R1", "10", "2", "R1 a")
+        Dim lot2 As String = Receive("R1", "5", "2", "R1 b")
+        Assert.Equal("Die daten sind gespeichert", Issue("R1", "R1-P1", "", {lot1, "3", "4"}, {lot1, "2", "4.5"}))
+        Assert.Equal("5", Value("select Restliche from Eingang where EingangID = " & lot1))
+        Assert.Equal("5", Value("select Restliche from Eingang where EingangID = " & lot2))
+        Assert.StartsWith("Bitte geben Sie den gewuenschte anzahl kleiner als verfübar anzahl ein", Issue("R1", "R1-P2", "", {lot2, "6", "4"}))
+        Assert.Equal("5", Value("select Restliche from Eingang where EingangID = " & lot2))
+        Assert.False(RowExists("AusgangDescriptive", "ProjektName = 'R1-P2'"))
+    End Sub
+
+    ' Raising the price of a receipt of which 4 went out at the old price writes a row that gives
+    ' those 4 back the difference, also for a receipt without a storage place; the profit stays true.
+    <Fact>
+    Public Sub APriceChangeAfterAnIssueWritesTheCorrectionRowAndKeepsTheProfit()
+        MasterData("R2")
+        Dim lot As String = Receive("R2", "10", "2.5", "R2 a")
+        Issue("R2", "R2-P1", "", {lot, "4", "5"})
+        Using form As New FrmEingang
+            form.Show()
+            Click(form.cmdRefresh)
+            SelectRow(form.dgEingang, "EingangID", lot)
+            Click(form.cmdEdit)
+            form.chkLagerOrt.Checked = False
+            form.txtEinzelPreis.Text = "3"
+            Assert.Equal("", Click(form.cmdSave))
+        End Using
+        Assert.Equal({"4", "0", "-0.5", ""}, Rows("select Anzahl, Restliche, EinzelPreis, LagerOrtID from Eingang where EingangIDUpdated = " & lot)(0).ItemArray.Select(Function(v) v.ToString).ToArray())
+        Assert.Equal({"3", "6"}, Rows("select EinzelPreis, Restliche from Eingang where EingangID = " & lot)(0).ItemArray.Select(Function(v) v.ToString).ToArray())
+        Using form As New FrmAuswertungArtikel
+            form.Show()
+            Choose(form.cboArtikel, "R2")
+            Assert.Equal("10", form.txtGewinn.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EntschadungTakesPiecesFromTheLotAndAsksBeforeTheSameEntryTwice()
+        MasterData("V15")
+        Dim lot As String = Receive("V15", "10", "1.2", "V15 a")
+        Assert.StartsWith("Bitte geben Sie den Anzahl ein", Compensate("V15", lot, "", "kaputt"))
+        Assert.Equal("Die daten sind gespeichert", Compensate("V15", lot, "2", "kaputt"))
+        Assert.True(RowExists("Entschadung", "EingangID = " & lot & " and Anzahl = 2 and EntschadungBemerkung = 'kaputt' and EntschadungDatum = #02/04/2024#"))
+        Assert.Equal("8", Value("select Restliche from Eingang where EingangID = " & lot))
+        Assert.Contains("bereit existiert.", Compensate("V15", lot, "2", "kaputt", DialogResult.No))
+        Assert.Equal(1, Rows("select * from Entschadung where EingangID = " & lot).Count)
+        Assert.Equal("8", Value("select Restliche from Eingang where EingangID = " & lot))
+    End Sub
+
+    <Fact>
+    Public Sub PlacementMovesAReceiptWithoutStoragePlaceToTheChosenOne()
+        MasterData("V11")
+        Dim lot As String = Receive("V11", "5", "1", "V11 a")
+        Using form As New FrmLagerOrtPlacement
+            form.Show()
+            form.chkEingang.Checked = True
+            SelectRow(form.dgLagerortPlacement, "EingangID", lot)
+            Assert.Equal("Bitte selektieren Sie den ziellagerort", Click(form.cmdSave))
+            Choose(form.cboLagerOrt, "V11")
+            Assert.StartsWith("Möchten Sie den Artikel : Schraube", Click(form.cmdSave, DialogResult.Yes))
+            Assert.Empty(GridRows(form.dgLagerortPlacement, "EingangID", lot))
+        End Using
+        Assert.True(RowExists("EingangDescriptive", "EingangID = " & lot & " and LagerOrtName = 'V11'"))
+    End Sub
+End Class
+End Namespace

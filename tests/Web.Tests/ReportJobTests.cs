@@ -1,0 +1,235 @@
+using System;
+using System.Collections.Generic;
+using System.Configuration;
+using System.Data;
+using System.Data.Common;
+using System.Globalization;
+using System.IO;
+using System.Linq;
+using System.Net.Http;
+using System.Text;
+using System.Web.Http;
+using Newtonsoft.Json;
+using Newtonsoft.Json.Linq;
+using OfficeOpenXml;
+using Xunit;
+
+namespace Warehouse.Tests
+{
+    /// <summary>
+    /// The report jobs through the site's Web API routes and the Excel exports of ReportController, served
+    /// in memory, against the database servers that web/db/servers.sh starts. The rows are entered once, in
+    /// a workshop, work order and stations of their own, so each report is asked for this run's rows only.
+    /// </summary>
+    public class ReportJobTests
+    {
+        private static readonly HttpClient Client;
+        private static readonly string Run = DateTime.Now.ToString("ddHHmmssfff");
+        private static readonly string Area = "A" + Run, Wo = "WO" + Run, So = "SO" + Run, Weld = "HJ" + Run, Part = "CELL" + Run;
+        private static readonly string[] Sn = Enumerable.Range(1, 5).Select(i => "R" + Run + "-" + i).ToArray();
+        private static readonly string Day, Night;
+
+        static ReportJobTests()
+        {
+            SqlServer.Registration.Register();
+            var config = new HttpConfiguration();
+            Global.Register(config);
+            config.IncludeErrorDetailPolicy = IncludeErrorDetailPolicy.Always;
+            config.EnsureInitialized();
+            Client = new HttpClient(new HttpServer(config)) { BaseAddress = new Uri("http://localhost/") };
+
+            foreach (var s in new[] { new object[] { 1, "白班" }, new object[] { 2, "夜班" } })
+                Sql("insert into mes_main.dbo.df_shift_type(shift_type,descriptions) select @p0,@p1 where not exists (select 1 from mes_main.dbo.df_shift_type where shift_type = @p0)", s);
+            Day = (string)Sql("select descriptions from mes_main.dbo.df_shift_type where shift_type = 1");
+            Night = (string)Sql("select descriptions from mes_main.dbo.df_shift_type where shift_type = 2");
+            Sql("insert into mes_main.dbo.df_areas(area_code,descriptions) values (@p0,@p0)", Area);
+            foreach (var w in new[] { new[] { Weld, "M10" }, new[] { "DC" + Run, "M15" }, new[] { "CY" + Run, "N30" } })
+                Sql("insert into mes_main.dbo.config_workstation(wks_id,wks_desc,area_code,line_id,process_code) values (@p0,@p0,@p1,'L1',@p2)", w[0], Area, w[1]);
+            Sql("insert into mes_main.dbo.wo_mfg(workorder,area_code,product_code,sale_order,customer,wo_status,plan_qty,sn_qty,cell_qty,mod_type) values (@p0,@p1,'P1',@p2,'C1','O',5,5,'60','M1')", Wo, Area, So);
+            // Five modules: two packed on a pallet in stock, one at full inspection, one scrapped, one welded.
+            string pallet = "PL" + Run;
+            for (int i = 0; i < 5; i++)
+                Sql("insert into mes_main.dbo.assembly_status(serial_nbr,workorder,product_code,area_code,process_code,wks_visit_date,serial_status,final_grade,pallet_nbr) values (@p0,@p1,'P1',@p2,@p3,'2020-03-10 12:00',@p4,@p5,@p6)",
+                    Sn[i], Wo, Area, i < 2 ? "P10" : "M10", i == 3 ? "S" : "N", i < 2 ? "A" : "B", i < 2 ? pallet : null);
+            Sql("insert into mes_main.dbo.pack_pallets(pallet_nbr,workorder,product_code,pallet_qty,power_grade) values (@p0,@p1,'P1',2,300)", pallet, Wo);
+            object stock = Sql("insert into wh.dbo.tstock(name,type) values (@p0,'1') returning id", "ST" + Run);
+            object location = Sql("insert into wh.dbo.tstoragelocation(locationname,stockid) values (@p0,@p1) returning id", "K" + Run, stock);
+            Sql("insert into wh.dbo.tstockinlog(palletno,storagelocationid,status,createtime) values (@p0,@p1,2,'2020-03-12')", pallet, location);
+            // Welding: two modules on the day shift of the 10th, two on its night shift (one after midnight),
+            // one on the next day shift; layup and lamination take fewer.
+            Visit(0, Weld, "2020-03-10 09:00", 1); Visit(1, Weld, "2020-03-10 09:10", 1); Visit(2, Weld, "2020-03-10 21:00", 2);
+            Visit(3, Weld, "2020-03-11 02:00", 2); Visit(4, Weld, "2020-03-11 09:00", 1);
+            Visit(0, "DC" + Run, "2020-03-10 10:00", 1); Visit(1, "DC" + Run, "2020-03-10 10:10", 1); Visit(2, "DC" + Run, "2020-03-10 22:00", 2);
+            Visit(0, "CY" + Run, "2020-03-10 11:00", 1);
+            // Broken cells at welding: 2 on the 10th, 1 on the 11th.
+            Sql("insert into mes_main.dbo.defects(serial_nbr,wks_id,create_date,process_code,defect_cell_qty) values (@p0,@p1,'2020-03-10 21:30','M10',2)", Sn[2], Weld);
+            Sql("insert into mes_main.dbo.defects(serial_nbr,wks_id,create_date,process_code,defect_cell_qty) values (@p0,@p1,'2020-03-11 02:30','M10',1)", Sn[3], Weld);
+            // The cell part: bill of materials, issue, two lots, and three modules built from the first.
+            Sql("insert into mes_level4_iface.dbo.master_part(bom_part_nbr,part_type,descriptions) values (@p0,'CELL','cell')", Part);
+            Sql("insert into mes_main.dbo.config_bom_mfg(workorder,bom_part_nbr,uom,serial_requirement,lost_ratio) values (@p0,@p1,'PCS',60,0.01)", Wo, Part);
+            Sql("insert into mes_main.dbo.wo_material_issue(wo_schedule_nbr,bom_part_nbr,issue_qty,uom) values (@p0,@p1,400,'PCS')", Wo, Part);
+            Sql("insert into mes_main.dbo.pack_material_lot(lot_nbr,lot_qty,part_nbr,supplier_code,workorder,lot_qty_remaining) values (@p0,300,@p1,'SUP',@p2,50)", "L1" + Run, Part, Wo);
+            Sql("insert into mes_main.dbo.pack_material_lot(lot_nbr,lot_qty,part_nbr,supplier_code,workorder,lot_qty_remaining) values (@p0,100,@p1,'SUP',@p2,100)", "L2" + Run, Part, Wo);
+            for (int i = 0; i < 3; i++)
+                Sql("insert into mes_main.dbo.trace_componnet_lot(serial_nbr,wks_id,part_type,part_nbr,supplier_code,lot_nbr) values (@p0,@p1,'CELL',@p2,'SUP',@p3)", Sn[i], Weld, Part, "L1" + Run);
+            // Once-molding: the first three modules pass EL after welding; the third is held by QC.
+            for (int i = 0; i < 3; i++)
+                Sql("insert into mes_level2_iface.dbo.el(serial_nbr,wks_id,wks_visit_date,process_code) values (@p0,'EL1','2020-03-10 23:00','QEL')", Sn[i]);
+            Sql("insert into mes_main.dbo.qc_visit(serial_nbr,visit_type) values (@p0,'H')", Sn[2]);
+        }
+
+        private static void Visit(int module, string wks, string time, int shift)
+        {
+            Sql("insert into mes_main.dbo.trace_workstation_visit(serial_nbr,wks_id,wks_visit_date,shift_type,operator) values (@p0,@p1,@p2,@p3,'op')", Sn[module], wks, DateTime.Parse(time), shift);
+        }
+
+        // SQL on the SQL Server databases, through the provider the site uses; values go as @p0, @p1...
+        private static object Sql(string sql, params object[] values)
+        {
+            using (DbConnection connection = DbProviderFactories.GetFactory("System.Data.SqlClient").CreateConnection())
+            {
+                connection.ConnectionString = ConfigurationManager.ConnectionStrings["mesConn"].ConnectionString;
+                connection.Open();
+                DbCommand command = connection.CreateCommand();
+                command.CommandText = sql;
+                for (int i = 0; i < values.Length; i++)
+                {
+                    DbParameter p = command.CreateParameter();
+                    p.ParameterName = "@p" + i;
+                    p.Value = values[i] ?? DBNull.Value;
+                    command.Parameters.Add(p);
+                }
+                return command.ExecuteScalar();
+            }
+        }
+
+        private static JToken Post(string route, object body)
+        {
+            var content = new StringContent(JsonConvert.SerializeObject(body), Encoding.UTF8, "application/json");
+            HttpResponseMessage response = Client.PostAsync("api/" + route, content).Result;
+            string text = response.Content.ReadAsStringAsync().Result;
+            Assert.True(response.IsSuccessStatusCode, text);
+            return JToken.Parse(text);
+        }
+
+        [Fact]
+        public void Shift_production_counts_the_modules_of_each_shift_in_the_range()
+        {
+            // The night shift of the 10th runs past midnight: its 02:00 visit belongs to it; the next day shift does not.
+            JToken rows = Post("ShiftProduction/ShiftProduction", new { workshop = Area, begintime = "2020-03-10 08:00", endtime = "2020-03-11 08:00", station = "", workorder = "", type = "", mod = "" });
+            Assert.Equal(new[] { "1:2", "2:2" }, rows.Select(r => (int)r["shift_type"] + ":" + (int)r["qty"]));
+
+            JToken welding = Post("ShiftProduction/ShiftProduction", new { workshop = Area, begintime = "2020-03-10 00:00", endtime = "2020-03-12 00:00", station = "M10", workorder = Wo, type = "M1", mod = "" });
+            Assert.Equal(new[] { "1:3", "2:2" }, welding.Select(r => (int)r["shift_type"] + ":" + (int)r["qty"]));
+
+            Assert.Empty(Post("ShiftProduction/ShiftProduction", new { workshop = Area, begintime = "2020-03-11 08:00", endtime = "2020-03-10 08:00", station = "", workorder = "", type = "", mod = "" }));
+        }
+
+        [Fact]
+        public void Batch_rate_counts_each_step_the_stock_in_and_the_scrap_of_a_work_order()
+        {
+            JObject row = (JObject)Post("BatchRate/BatchRate", new { sale_order = "", workorder = Wo, workshop = "" }).Single();
+            Assert.Equal(new[] { 5, 5, 3, 1, 2, 1, 2 }, new[] { "plan_qty", "hj", "dc", "cy", "rk", "bf", "bz" }.Select(k => (int)row[k]));
+            Assert.Equal(40.00m, (decimal)row["rate"]);
+
+            // The workshop filter narrows to the work order's area; another area has none of it.
+            Assert.Single(Post("BatchRate/BatchRate", new { sale_order = So, workorder = "", workshop = Area }));
+            Assert.Empty(Post("BatchRate/BatchRate", new { sale_order = So, workorder = "", workshop = "X" + Run }));
+        }
+
+        [Fact]
+        public void Fragmentation_rate_is_broken_cells_per_thousand_welded_by_day()
+        {
+            JToken rows = Post("FragmentationRate/FragmentationRate", new { machine = "", workshop = Area, bt = "2020-03-10", et = "2020-03-12" });
+            Assert.Equal(new[] { "2020-03-10 3 180 2 11.11", "2020-03-11 2 120 1 8.33" },
+                rows.Select(r => string.Join(" ", (string)r["YYMMDD"], (int)r["modules"], (int)r["cells"], (int)r["broken"], ((decimal)r["rate"]).ToString("0.00"))));
+
+            Assert.Empty(Post("FragmentationRate/FragmentationRate", new { machine = Weld, workshop = Area, bt = "2020-03-12", et = "2020-03-10" }));
+        }
+
+        [Fact]
+        public void Daily_station_capacity_puts_each_visit_in_its_calendar_day_and_shift()
+        {
+            JToken rows = Post("CurEverydayStationCapacity/CurEverydayStationCapacity", new { workshop = Area, station = "M10", year = "2020", month = "3" });
+            Assert.Equal(2, rows.Count());
+            JToken day = rows.Single(r => (string)r["shift"] == Day), night = rows.Single(r => (string)r["shift"] == Night);
+            Assert.Equal(new[] { 2, 1 }, new[] { (int)day["10"], (int)day["11"] });
+            Assert.Equal(new[] { 1, 1 }, new[] { (int)night["10"], (int)night["11"] });
+            Assert.Equal(31, ((JObject)day).Properties().Count(p => int.TryParse(p.Name, out _)));
+        }
+
+        [Fact]
+        public void Data_query_lists_the_modules_asked_for_or_all_of_the_work_order()
+        {
+            Assert.Equal(Sn.OrderBy(s => s), Post("DataQuery/DataQuery", new { wo = Wo, bt = "", et = "", text = "" }).Select(r => (string)r["serial_nbr"]));
+            Assert.Equal(new[] { Sn[0], Sn[2] }, Post("DataQuery/DataQuery", new { wo = Wo, bt = "", et = "", text = Sn[2] + "\n" + Sn[0] }).Select(r => (string)r["serial_nbr"]));
+            Assert.Empty(Post("DataQuery/DataQuery", new { wo = Wo, bt = "2020-03-11", et = "2020-03-10", text = "" }));
+        }
+
+        [Fact]
+        public void Station_lot_listing_gives_a_station_header_then_its_modules_of_the_shift()
+        {
+            // The header row's blank columns stand for the datetime and number columns below them.
+            JToken rows = Post("EveryStationLotInfo/Station_capacity", new { StartDTFlg = "Y", StartDateTime = "2020-03-10", EndDTFlg = "Y", EndDateTime = "2020-03-12", WorkShop = Area, Banci = Night, Station = "M10" });
+            Assert.Equal("+", (string)rows[0]["EX"]);
+            Assert.Equal(new[] { "焊接", "焊接", "焊接" }, rows.Select(r => (string)r["站点"]));
+            Assert.Equal(new[] { Sn[2], Sn[3] }, rows.Skip(1).Select(r => (string)r["序列号"]).OrderBy(s => s));
+            Assert.All(rows.Skip(1), r => Assert.Equal(Night, (string)r["班次"]));
+        }
+
+        [Fact]
+        public void Once_molding_rate_pivots_passes_and_good_modules_per_day()
+        {
+            JToken wks = Post("OnceMoldingRate/OnceMoldingRate", new { machine = Weld, workshop = Area, bt = "2020-03-10", et = "2020-03-12" })[0]["data"];
+            Assert.Equal(new[] { "1 2 2 100%", "2 1 0 0%" }, wks.OrderBy(r => (int)r["shift_type"])
+                .Select(r => string.Join(" ", (int)r["shift_type"], (int)r["2020-03-10过站数"], (int)r["2020-03-10良品数"], (string)r["2020-03-10良品率"])));
+
+            // No module in the range: no day columns to pivot, and no rows.
+            Assert.Empty(Post("OnceMoldingRate/OnceMoldingRate", new { machine = Weld, workshop = Area, bt = "2020-04-01", et = "2020-04-02" })[0]["data"]);
+        }
+
+        [Fact]
+        public void Line_positions_export_holds_the_report_headings_and_figures()
+        {
+            var result = new Warehouse.Controllers.Report.ReportController().LinePositionsExcel(new List<string> { So, Wo });
+            Assert.Equal(SelvaNor.Common.ExcelExportHelper.ExcelContentType, result.ContentType);
+            using (var package = new ExcelPackage(new MemoryStream(result.FileContents)))
+            {
+                ExcelWorksheet sheet = package.Workbook.Worksheets.First();
+                Assert.Equal(2, sheet.Dimension.End.Row);
+                Assert.Equal(new object[] { "订单号", "组件数量", "工单", "料号", "核定用量", "损耗用量", "标准用量", "仓库实发量", "产线领用量", "订单结余量", "超出/结约", "报废物料" },
+                    new[] { 1, 2, 3, 6, 9, 11, 12, 13, 14, 15, 16, 17 }.Select(c => sheet.Cells[1, c].Value));
+                // 5 modules x 60 cells, 1% loss; 400 issued, lots of 300 + 100 with 150 left; 3 modules built.
+                Assert.Equal(new[] { So, "5", Wo, Part, "300", "3", "303", "400", "400", "150", "-97", "70" },
+                    new[] { 1, 2, 3, 6, 9, 11, 12, 13, 14, 15, 16, 17 }.Select(c => sheet.Cells[2, c].Value is double d ? d.ToString("0.##", CultureInfo.InvariantCulture) : (string)sheet.Cells[2, c].Value));
+            }
+        }
+
+        [Fact]
+        public void Excel_export_writes_heading_serial_numbers_and_only_the_chosen_columns()
+        {
+            var table = new DataTable();
+            table.Columns.Add("a");
+            table.Columns.Add("b", typeof(int));
+            table.Columns.Add("c");
+            table.Rows.Add("x", 1, "p");
+            table.Rows.Add("y", DBNull.Value, "q");
+
+            using (var package = new ExcelPackage(new MemoryStream(SelvaNor.Common.ExcelExportHelper.ExportExcel(table, "标题", true, "c", "a"))))
+            {
+                ExcelWorksheet sheet = package.Workbook.Worksheets.First();
+                Assert.Equal("标题", sheet.Cells[1, 1].Value);
+                Assert.Equal(new object[] { "序号", "c", "a", 1d, "p", "x", 2d, "q", "y" },
+                    Enumerable.Range(2, 3).SelectMany(r => Enumerable.Range(1, 3).Select(c => sheet.Cells[r, c].Value)));
+                Assert.Equal(3, sheet.Dimension.End.Column);
+            }
+
+            using (var package = new ExcelPackage(new MemoryStream(SelvaNor.Common.ExcelExportHelper.ExportExcel(table, "", false))))
+            {
+                ExcelWorksheet sheet = package.Workbook.Worksheets.First();
+                Assert.Equal(new object[] { "a", "b", "c" }, Enumerable.Range(1, 3).Select(c => sheet.Cells[1, c].Value));
+                Assert.Equal(new object[] { "y", null, "q" }, Enumerable.Range(1, 3).Select(c => sheet.Cells[3, c].Value));
+            }
+        }
+    }
+}
