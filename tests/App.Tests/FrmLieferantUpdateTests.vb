@@ -26,15 +26,5 @@ Public Class FrmLieferantUpdateTests
             Assert.False(RowExists("Lieferant", "LieferantName = 'Alt' and LieferantNr = '" & nr & "'"))
         End Using
     End Sub
-
-    ' What openConnection does when MDIWarehouse loads, on db\Warehouse.mdb beside this test
-    ' assembly: under the test host, openConnection's StartupPath is the test platform's folder.
-    Private Shared Sub OpenTestDatabase()
-        If globalConnection.State = ConnectionState.Open Then Return
-        Dim folder As String = IO.Path.GetDirectoryName(GetType(FrmLieferantUpdateTests).Assembly.Location)
-        globalConnection.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & IO.Path.Combine(folder, "db", "Warehouse.mdb")
-        globalConnection.Open()
-        makeNewDataAdapter()
-    End Sub
 End Class
 End Namespace

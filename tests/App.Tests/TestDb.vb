@@ -99,6 +99,11 @@ Friend Module TestDb
         Return grid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Convert.ToString(r.Cells(column).Value) = value).ToArray()
     End Function
 
+    ' The values the grid shows in one column.
+    Friend Function Column(ByVal grid As DataGridView, ByVal name As String) As String()
+        Return grid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) Convert.ToString(r.Cells(name).Value)).ToArray()
+    End Function
+
     ' A receipt booked in frmEingang; closing the form ends its session. Gives the EingangID.
     Friend Function Receive(ByVal nr As String, ByVal anzahl As String, ByVal preis As String, ByVal text As String, Optional ByVal inStorage As Boolean = False) As String
         Using form As New FrmEingang

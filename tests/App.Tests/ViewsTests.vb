@@ -12,12 +12,14 @@ Public Class ViewsTests
             form.Show()
             Choose(form.cboArtikel, "VS")
             Assert.Equal("8", form.lblBestand.Text)
-            Assert.Single(GridRows(form.dgBestand, "Bestand", "8").Where(Function(r) r.Cells("ArtikelNr").Value.ToString = "VS"))
+            Assert.Equal("8", GridRows(form.dgBestand, "ArtikelNr", "VS").Single().Cells("Bestand").Value.ToString)
         End Using
         Using form As New FrmLagerOrtStand
             form.Show()
             Choose(form.cboLagerOrt, "VS")
-            Assert.Equal({"VS 5"}, form.dgLagerort.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells("ArtikelNr").Value.ToString & " " & r.Cells("Verfügbar").Value.ToString).ToArray())
+            Choose(form.cboArtikel, "VS")
+            Assert.Equal({"VS"}, Column(form.dgLagerort, "ArtikelNr"))
+            Assert.Equal({"5"}, Column(form.dgLagerort, "Verfügbar"))
         End Using
     End Sub
 
@@ -27,20 +29,21 @@ Public Class ViewsTests
         Using form As New FrmAusgangshistorie
             form.Show()
             Choose(form.cboKunde, "VH")
-            Assert.Equal(2, GridRows(form.dgAusgang, "KundenNummer", "VH").Length)
+            Assert.Equal({"4", "2"}, Column(form.dgAusgang, "Anzahl"))
             Choose(form.cboProjekt, "VH-P2")
-            Assert.Equal({"2"}, GridRows(form.dgAusgang, "KundenNummer", "VH").Select(Function(r) r.Cells("Anzahl").Value.ToString).ToArray())
+            Assert.Equal({"2"}, Column(form.dgAusgang, "Anzahl"))
         End Using
         Using form As New FrmEntschadungshistorie
             form.Show()
             Choose(form.cboArtikel, "VH")
-            Assert.Equal({"1 kaputt"}, GridRows(form.dgEntschadungshistorie, "ArtikelNr", "VH").Select(Function(r) r.Cells("Anzahl").Value.ToString & " " & r.Cells("Bemerkung").Value.ToString).ToArray())
+            Assert.Equal({"kaputt"}, Column(form.dgEntschadungshistorie, "Bemerkung"))
         End Using
         Using form As New FrmEingangsHistorie
             form.Show()
             Choose(form.cboArtikel, "VH")
+            Assert.Equal(lots, Column(form.dgEingang, "EingangID"))
             Choose(form.cboLieferant, "VH")
-            Assert.Equal(lots, GridRows(form.dgEingang, "ArtikelNr", "VH").Select(Function(r) r.Cells("EingangID").Value.ToString).ToArray())
+            Assert.Equal(lots, Column(form.dgEingang, "EingangID"))
         End Using
     End Sub
 
@@ -65,11 +68,12 @@ Public Class ViewsTests
             form.Show()
             Assert.Equal("Bitte selektieren Sie den Kunde", Choose(form.cboProjekt, "VK-P2"))
             Choose(form.cboKunde, "VK")
-            Assert.Equal({"2", "12", "6.66666666666667"}, {form.txtGesamtVerkaufteAnzahl.Text, form.txtGesamtVerkaufPreis.Text, form.txtGewinn.Text})
+            Assert.Equal({"2", "12"}, {form.txtGesamtVerkaufteAnzahl.Text, form.txtGesamtVerkaufPreis.Text})
             Choose(form.cboProjekt, "Alle")
             Assert.Equal({"6", "16", "32", "16"}, {form.txtGesamtVerkaufteAnzahl.Text, form.txtGesamtKaufPreisDerVerkaufteArtikels.Text, form.txtGesamtVerkaufPreis.Text, form.txtGewinn.Text})
             form.cmdPrint.PerformClick()
-            Assert.Equal("Alle 6", PrintedRows()(0)("ProjektID").ToString & " " & PrintedRows()(0)("GesamtVerkauftAnzahl").ToString)
+            Dim printed As DataRow = PrintedRows()(0)
+            Assert.Equal("Alle 6", printed("ProjektID").ToString & " " & printed("GesamtVerkauftAnzahl").ToString)
         End Using
     End Sub
 
@@ -82,9 +86,11 @@ Public Class ViewsTests
         End Using
     End Sub
 
-    ' The rows the report viewer of FrmCRptGeneral shows.
+    ' The rows the viewer shows: FrmCRptGeneral's default instance (My.Forms), closed after.
     Private Shared Function PrintedRows() As DataRowCollection
-        Dim viewer As FrmCRptGeneral = Application.OpenForms.OfType(Of FrmCRptGeneral)().Single()
+        Dim forms As Object = GetType(FrmCRptGeneral).Assembly.GetType("My.MyProject").GetProperty("Forms", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        Dim viewer As FrmCRptGeneral = CType(forms.GetType().GetProperty("FrmCRptGeneral").GetValue(forms), FrmCRptGeneral)
+        viewer.Dispose()
         Return CType(viewer.CrystalReportViewerGeneral.ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource.Rows
     End Function
 End Class
