@@ -2,6 +2,7 @@ using System;
 using System.CodeDom.Compiler;
 using System.Collections.Generic;
 using System.IO;
+using System.Security.Principal;
 using System.Web;
 using System.Web.Mvc;
 using System.Web.Mvc.Razor;
@@ -27,23 +28,27 @@ namespace Warehouse.Tests
 
         private class Request : HttpRequestWrapper
         {
-            public Request(string url) : base(new HttpRequest("", url, "")) { }
-            public override bool IsAuthenticated { get { return false; } }
+            private readonly bool authenticated;
+            public Request(string url, bool authenticated) : base(new HttpRequest("", url, "")) { this.authenticated = authenticated; }
+            public override bool IsAuthenticated { get { return authenticated; } }
             public override bool IsLocal { get { return false; } }
         }
 
-        // A request with no forms ticket.
+        // A request with no forms ticket, or (userid given) with the ticket of that user.
         private class Context : HttpContextBase
         {
             private readonly HttpRequestBase request;
             private readonly HttpResponseBase response;
+            private readonly IPrincipal user;
             private readonly IDictionary<object, object> items = new Dictionary<object, object>();
-            public Context(string url, StringWriter output)
+            public Context(string url, StringWriter output, string userid = null)
             {
-                request = new Request(url);
+                request = new Request(url, userid != null);
                 response = new HttpResponseWrapper(new HttpResponse(output));
+                user = new GenericPrincipal(new GenericIdentity(userid ?? ""), new string[0]);
             }
             public override HttpRequestBase Request { get { return request; } }
+            public override IPrincipal User { get { return user; } set { } }
             public override HttpResponseBase Response { get { return response; } }
             public override System.Collections.IDictionary Items { get { return (System.Collections.IDictionary)items; } }
         }
@@ -77,18 +82,18 @@ namespace Warehouse.Tests
             return output.ToString();
         }
 
-        // The filter as Application_Start registers it, deciding on WarehouseController.StockIn.
-        private static ActionResult Filter(ControllerContext controllerContext)
+        // The filter as Application_Start registers it, deciding on an action of WarehouseController.
+        private static ActionResult Filter(ControllerContext controllerContext, string actionName = "StockIn")
         {
             var controller = new ReflectedControllerDescriptor(typeof(WarehouseController));
-            var action = controller.FindAction(controllerContext, "StockIn");
+            var action = controller.FindAction(controllerContext, actionName);
             var executing = new ActionExecutingContext(controllerContext, action, new Dictionary<string, object>());
             new CustomAuthorizeAttribute { IsCheck = true }.OnActionExecuting(executing);
             return executing.Result;
         }
 
         [Fact]
-        public void Stock_in_page_shows_its_inputs_and_sends_a_user_without_permission_away()
+        public void Stock_in_page_shows_its_inputs_to_a_permitted_user_and_sends_others_away()
         {
             var http = new Context("http://localhost/Warehouse/StockIn", new StringWriter());
             var controllerContext = new ControllerContext(new RequestContext(http, new RouteData()), new WarehouseController());
@@ -97,7 +102,20 @@ namespace Warehouse.Tests
             Assert.Equal("Error", redirect.RouteValues["controller"]);
             Assert.Equal("NoPermission", redirect.RouteValues["action"]);
 
-            string html = Render("~/Views/Warehouse/StockIn.cshtml", controllerContext);
+            // A signed-in user whose role holds the permission with Remark "StockIn" (and no other), entered
+            // through WarehouseJobTests, whose setup puts the configuration and providers in place first.
+            string run = Guid.NewGuid().ToString("N");
+            object user = WarehouseJobTests.Sql("insert into wh.dbo.tusers(username) values (@p0) returning userid", "U" + run);
+            object role = WarehouseJobTests.Sql("insert into wh.dbo.troles(rolename) values (@p0) returning roleid", "R" + run);
+            object permission = WarehouseJobTests.Sql("insert into wh.dbo.tpermission(permissionname,remark) values (@p0,'StockIn') returning permissionid", "入库" + run);
+            WarehouseJobTests.Sql("insert into wh.dbo.tuserroles(userid,roleid) values (@p0,@p1)", user, role);
+            WarehouseJobTests.Sql("insert into wh.dbo.trolepermissions(roleid,permissionid) values (@p0,@p1)", role, permission);
+            var signedIn = new ControllerContext(new RequestContext(new Context("http://localhost/Warehouse/StockIn", new StringWriter(), user.ToString()), new RouteData()), new WarehouseController());
+
+            Assert.Null(Filter(signedIn));
+            Assert.Equal("NoPermission", Assert.IsType<RedirectToRouteResult>(Filter(signedIn, "LCL")).RouteValues["action"]);
+
+            string html = Render("~/Views/Warehouse/StockIn.cshtml", signedIn);
             Assert.Contains("name=\"palletno\"", html);
             Assert.Contains("name=\"locationid\"", html);
             Assert.Contains("q(this,'api/StockIn/StockIn')", html);

@@ -84,7 +84,7 @@ namespace Warehouse.Tests
         }
 
         // SQL on the SQL Server databases, through the provider the site uses; values go as @p0, @p1...
-        private static object Sql(string sql, params object[] values)
+        internal static object Sql(string sql, params object[] values)
         {
             using (DbConnection connection = DbProviderFactories.GetFactory("System.Data.SqlClient").CreateConnection())
             {

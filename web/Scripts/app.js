@@ -3,7 +3,7 @@
 var root = document.documentElement.getAttribute('data-root') || '/';
 
 // The inputs of form f as the JSON body the routes read: "a.b" names nest, data-list inputs are
-// comma-separated arrays, data-json inputs are JSON, checkboxes are booleans.
+// comma-separated arrays, data-json inputs are JSON, checkboxes are booleans, empty data-null inputs are null.
 function body(f) {
     var o = {};
     Array.prototype.forEach.call(f.elements, function (e) {
@@ -11,6 +11,7 @@ function body(f) {
         var v = e.type == 'checkbox' ? e.checked : e.value;
         if (e.hasAttribute('data-list')) v = v ? v.split(',') : [];
         if (e.hasAttribute('data-json')) v = v ? JSON.parse(v) : null;
+        if (e.hasAttribute('data-null') && v === '') v = null;
         var p = e.name.split('.'), t = o;
         for (var i = 0; i < p.length - 1; i++) t = t[p[i]] = t[p[i]] || {};
         t[p[p.length - 1]] = v;
@@ -41,6 +42,7 @@ function table(a) {
     var r = rows(a), h = '';
     if (!r && a && a.Message) return '<p>' + esc(a.Message + ' ' + (a.ExceptionMessage || a.MessageDetail || '')) + '</p>';
     if (!r) return '<pre>' + esc(JSON.stringify(a, null, 1)) + '</pre>';
+    if (!r.length) return '<p>0 行</p>';
     var cols = [];
     r.forEach(function (x) { if (x && typeof x == 'object') for (var k in x) if (cols.indexOf(k) < 0) cols.push(k); });
     if (!cols.length) return '<p>' + esc(r.join(', ')) + '</p>';
