@@ -1,8 +1,6 @@
 using System;
 using System.Collections.Generic;
-using System.Configuration;
 using System.Data;
-using System.Data.Common;
 using System.Globalization;
 using System.IO;
 using System.Linq;
@@ -83,25 +81,7 @@ namespace Warehouse.Tests
             Sql("insert into mes_main.dbo.trace_workstation_visit(serial_nbr,wks_id,wks_visit_date,shift_type,operator) values (@p0,@p1,@p2,@p3,'op')", Sn[module], wks, DateTime.Parse(time), shift);
         }
 
-        // SQL on the SQL Server databases, through the provider the site uses; values go as @p0, @p1...
-        private static object Sql(string sql, params object[] values)
-        {
-            using (DbConnection connection = DbProviderFactories.GetFactory("System.Data.SqlClient").CreateConnection())
-            {
-                connection.ConnectionString = ConfigurationManager.ConnectionStrings["mesConn"].ConnectionString;
-                connection.Open();
-                DbCommand command = connection.CreateCommand();
-                command.CommandText = sql;
-                for (int i = 0; i < values.Length; i++)
-                {
-                    DbParameter p = command.CreateParameter();
-                    p.ParameterName = "@p" + i;
-                    p.Value = values[i] ?? DBNull.Value;
-                    command.Parameters.Add(p);
-                }
-                return command.ExecuteScalar();
-            }
-        }
+        private static object Sql(string sql, params object[] values) => WarehouseJobTests.Sql(sql, values);
 
         private static JToken Post(string route, object body)
         {
