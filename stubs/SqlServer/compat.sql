@@ -12,6 +12,7 @@ CREATE OR REPLACE FUNCTION charindex(text, text, int DEFAULT 1) RETURNS int LANG
   'SELECT CASE WHEN strpos(substr($2, greatest($3, 1)), $1) = 0 THEN 0 ELSE strpos(substr($2, greatest($3, 1)), $1) + greatest($3, 1) - 1 END';
 CREATE OR REPLACE FUNCTION charindex(text, numeric, int DEFAULT 1) RETURNS int LANGUAGE sql IMMUTABLE AS 'SELECT charindex($1, $2::text, $3)';
 CREATE OR REPLACE FUNCTION round(float8, int) RETURNS float8 LANGUAGE sql IMMUTABLE AS 'SELECT round($1::numeric, $2)::float8';
+CREATE OR REPLACE FUNCTION replace(numeric, text, text) RETURNS text LANGUAGE sql IMMUTABLE AS 'SELECT replace($1::text, $2, $3)';
 
 -- The unit of DATEPART, DATEADD and DATEDIFF (the rewriting quotes it) as PostgreSQL names it.
 CREATE OR REPLACE FUNCTION tsql_unit(text) RETURNS text LANGUAGE sql IMMUTABLE AS $$

@@ -169,7 +169,7 @@ namespace Warehouse.Tests
         }
 
         [Fact]
-        public void Line_positions_export_holds_the_report_headings_and_figures()
+        public void Line_positions_and_shift_production_exports_hold_the_report_headings_and_rows()
         {
             var result = new Warehouse.Controllers.Report.ReportController().LinePositionsExcel(new List<string> { So, Wo });
             Assert.Equal(SelvaNor.Common.ExcelExportHelper.ExcelContentType, result.ContentType);
@@ -182,6 +182,15 @@ namespace Warehouse.Tests
                 // 5 modules x 60 cells, 1% loss; 400 issued, lots of 300 + 100 with 150 left; 3 modules built.
                 Assert.Equal(new[] { So, "5", Wo, Part, "300", "3", "303", "400", "400", "150", "-97", "70" },
                     new[] { 1, 2, 3, 6, 9, 11, 12, 13, 14, 15, 16, 17 }.Select(c => sheet.Cells[2, c].Value is double d ? d.ToString("0.##", CultureInfo.InvariantCulture) : (string)sheet.Cells[2, c].Value));
+            }
+
+            // Grade B among the modules that passed station M15: the third; the fourth and fifth were only welded.
+            result = new Warehouse.Controllers.Report.ReportController().ShiftProductionExcel(new List<string> { Area, "M1", "B", "M15", "Null", So });
+            using (var package = new ExcelPackage(new MemoryStream(result.FileContents)))
+            {
+                ExcelWorksheet sheet = package.Workbook.Worksheets.First();
+                Assert.Equal(new[] { 2, 32 }, new[] { sheet.Dimension.End.Row, sheet.Dimension.End.Column });
+                Assert.Equal(new object[] { "组件序列号", Sn[2], "最终等级", "B", "托盘状态" }, new[] { sheet.Cells[1, 6], sheet.Cells[2, 6], sheet.Cells[1, 14], sheet.Cells[2, 14], sheet.Cells[1, 32] }.Select(c => c.Value));
             }
         }
 

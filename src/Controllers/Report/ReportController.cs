@@ -649,7 +649,7 @@ namespace Warehouse.Controllers.Report
 
             SelvaNor.BLL.ReportService service = new SelvaNor.BLL.ReportService();
 
-            System.Data.DataTable PackOutputDT = service.PackOutputQueryInfo(worklist.ToUpper() == "Null" ? "" : worklist, container.ToUpper() == "Null" ? "" : container, pallet_no.ToUpper() == "Null" ? "" : pallet_no, selDatecurrentlist.ToUpper() == "Null" ? "" : selDatecurrentlist, selDatePower.ToUpper() == "Null" ? "" : selDatePower, selDatelevellist.ToUpper() == "Null" ? "" : selDatelevellist, modellist.ToUpper() == "Null" ? "" : modellist, barcodelist.ToUpper() == "Null" ? "" : barcodelist);
+            System.Data.DataTable PackOutputDT = service.PackOutputQueryInfo2(worklist.ToUpper() == "Null" ? "" : worklist, container.ToUpper() == "Null" ? "" : container, pallet_no.ToUpper() == "Null" ? "" : pallet_no, selDatecurrentlist.ToUpper() == "Null" ? "" : selDatecurrentlist, selDatePower.ToUpper() == "Null" ? "" : selDatePower, selDatelevellist.ToUpper() == "Null" ? "" : selDatelevellist, modellist.ToUpper() == "Null" ? "" : modellist, barcodelist.ToUpper() == "Null" ? "" : barcodelist);
 
             Int32 icol = 0;
             PackOutputDT.Columns[icol++].ColumnName = "托盘号";

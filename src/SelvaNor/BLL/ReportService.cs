@@ -79,10 +79,42 @@ namespace SelvaNor.BLL
         public DataTable PackOutputQueryInfo(string workshop, string container, string pallet, string bt, string workorder, string et, string check, string lot) =>
             Table(new Warehouse.DAL.PackOutput.PackOutput().QueryInfo(N(workshop), U(bt), U(et), InList(lot), InList(container), InList(pallet), N(check), U(workorder)), 32,
                 "container_nbr pallet_nbr pack_seq workorder sale_order serial_nbr pack_date wks_visit_date wks_id power_grade current_grade exterior_grade el_grade final_grade pmax ff voc isc vpm ipm rs rsh eff env_temp tmod cell_supplier cell_uop cell_color cell_grade cell_type cell_eff pallet_status_desc");
+        /// <summary>
+        /// The older pack-output list (QueryInfo2): its 55 columns in the DAL's order, the unnamed one (cell grade, always '') left
+        /// empty; arguments as PackOutputQueryInfo's.
+        /// </summary>
+        public DataTable PackOutputQueryInfo2(string workshop, string container, string pallet, string bt, string workorder, string et, string check, string lot) =>
+            Table(new Warehouse.DAL.PackOutput.PackOutput().QueryInfo2(N(workshop), U(bt), U(et), InList(lot), InList(container), InList(pallet), N(check), U(workorder)), 55,
+                "pallet_nbr container_nbr serial_nbr workorder sale_order power_grade current_grade product_code el_grade exterior_grade final_grade wks_id pack_date descriptions pallet_status_desc shift_type"
+                + " pmax voc isc ff vpm ipm rs rsh eff env_temp surf_temp temp ivfile_path pack_seq check_nbr cell_supplier cell_color_desc cell_type_desc cell_grade cell_uop fff eva_supplier_code eva_thickness"
+                + " eva_lot_nbr bks_supplier_code bks_thickness bks_lot_nbr glass_supplier_code glass_thickness_desc glass_lot_nbr jbox_supplier_code jbox_model_desc jbox_lot_nbr frame_supplier_code"
+                + " frame_thickness_desc frame_lot_nbr customer product_code_original wks_visit_date");
         public DataTable PackOutputDetailQueryInfo(string workshop, string container, string pallet, string bt, string workorder, string et, string check, string lot) =>
             Table(new Warehouse.DAL.PackOutput.PackOutput().QueryDetailInfo(N(workshop), U(bt), U(et), InList(lot), InList(container), InList(pallet), N(check), U(workorder)), 9, "pallet_nbr serial_nbr voc isc pmax vpm ipm ff wks_visit_date");
-        /// <summary>The route's shift totals (its filters have no sales order).</summary>
-        public DataTable ShiftProduction(string workshop, string type, string mod, string station, string saleorder) => Table(new ShiftProductionDal().ShiftProduction(N(workshop), "", "", N(station), "", N(type), N(mod)), 4);
+        /// <summary>
+        /// The modules of a workshop, sales order, module type (type), final grade (mod) and station passed, in the
+        /// pack-output list's 32 columns (PackOutput.QueryInfo's, packed or not).
+        /// </summary>
+        public DataTable ShiftProduction(string workshop, string type, string mod, string station, string saleorder)
+        {
+            ReportDal rd = new ReportDal();
+            return Sql(@"select wh.containerno as container_nbr, ast.pallet_nbr, ast.pack_seq, ast.workorder, wm.sale_order, ast.serial_nbr, convert(varchar(100), ppk.pack_date, 120) as pack_date,
+  convert(varchar(100), iv.wks_visit_date, 120) as wks_visit_date, iv.wks_id, ast.power_grade, ast.current_grade, ast.exterior_grade, ast.el_grade, ast.final_grade, iv.pmax, iv.ff, iv.voc, iv.isc,
+  iv.vpm, iv.ipm, iv.rs, iv.rsh, iv.eff, iv.env_temp, iv.surf_temp as tmod, ms.descriptions as cell_supplier, a_uop.attr_value as cell_uop, a_color.attr_value as cell_color,
+  a_grade.attr_value as cell_grade, a_type.attr_value as cell_type, a_eff.attr_value as cell_eff, dps.pallet_status_desc
+  from mes_main.dbo.assembly_status ast
+  left join mes_level2_iface.dbo.iv iv on ast.serial_nbr = iv.serial_nbr
+  left join mes_main.dbo.pack_pallets ppk on ast.pallet_nbr = ppk.pallet_nbr
+  left join mes_main.dbo.df_pallet_status dps on ppk.pallet_status = dps.pallet_status
+  left join mes_main.dbo.trace_componnet_lot ab on ab.serial_nbr = ast.serial_nbr and ab.part_type = 'CELL'
+  left join mes_level4_iface.dbo.master_supplier ms on ab.supplier_code = ms.supplier_code
+  left join mes_main.dbo.wo_mfg wm on ast.workorder = wm.workorder
+  left join wh.dbo.tcontainerpallet wh on ast.pallet_nbr = wh.palletno"
+                + string.Concat("uop color grade type eff".Split(' ').Select(a => " left join mes_main.dbo.config_mat_attr a_" + a + " on ab.part_nbr = a_" + a + ".part_nbr and a_" + a + ".attr_code = 'cell_" + a + "'"))
+                + " where 1=1" + rd.And("wm.area_code = @workshop", "workshop", N(workshop)) + rd.And("wm.mod_type = @type", "type", N(type)) + rd.And("ast.final_grade = @mod", "mod", N(mod))
+                + rd.And("exists (select 1 from mes_main.dbo.trace_workstation_visit v join mes_main.dbo.config_workstation w on v.wks_id = w.wks_id where v.serial_nbr = ast.serial_nbr and w.process_code = @station)", "station", N(station))
+                + rd.And("wm.sale_order = @saleorder", "saleorder", N(saleorder)) + " order by ast.serial_nbr", rd, 32);
+        }
         public DataTable InventoryDT(string name, string locationname) => Table(new InventoryDal().Inventory(N(locationname), N(name)), 15);
         public DataTable InventoryJYDT(string name, string locationname) => Table(new InventoryJYDal().InventoryJY(N(locationname), N(name)), 14);
         public DataTable InventoryDetailedJYDT(string name, string locationname) => Table(new InventoryJYDal().InventoryDetailedJY(N(locationname), N(name)), 50);
