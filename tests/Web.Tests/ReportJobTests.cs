@@ -61,7 +61,7 @@ namespace Warehouse.Tests
             Visit(0, "CY" + Run, "2020-03-10 11:00", 1);
             // Broken cells at welding: 2 on the 10th, 1 on the 11th.
             Sql("insert into mes_main.dbo.defects(serial_nbr,wks_id,create_date,process_code,defect_cell_qty) values (@p0,@p1,'2020-03-10 21:30','M10',2)", Sn[2], Weld);
-            Sql("insert into mes_main.dbo.defects(serial_nbr,wks_id,create_date,process_code,defect_cell_qty) values (@p0,@p1,'2020-03-11 02:30','M10',1)", Sn[3], Weld);
+            Sql("insert into mes_main.dbo.defects(serial_nbr,wks_id,create_date,process_code,defect_cell_qty,position,remark) values (@p0,@p1,'2020-03-11 02:30','M10',1,'B6','隐裂')", Sn[3], Weld);
             // The cell part: bill of materials, issue, two lots, and three modules built from the first.
             Sql("insert into mes_level4_iface.dbo.master_part(bom_part_nbr,part_type,descriptions) values (@p0,'CELL','cell')", Part);
             Sql("insert into mes_main.dbo.config_bom_mfg(workorder,bom_part_nbr,uom,serial_requirement,lost_ratio) values (@p0,@p1,'PCS',60,0.01)", Wo, Part);
@@ -192,6 +192,25 @@ namespace Warehouse.Tests
                 Assert.Equal(new[] { 2, 32 }, new[] { sheet.Dimension.End.Row, sheet.Dimension.End.Column });
                 Assert.Equal(new object[] { "组件序列号", Sn[2], "最终等级", "B", "托盘状态" }, new[] { sheet.Cells[1, 6], sheet.Cells[2, 6], sheet.Cells[1, 14], sheet.Cells[2, 14], sheet.Cells[1, 32] }.Select(c => c.Value));
             }
+        }
+
+        [Fact]
+        public void Work_order_finish_status_and_stepper_exports_count_the_steps_and_list_the_defects()
+        {
+            // Framing (M45) by the first two modules, cleaning (N50) by the first; layup (M15) by three (seeded).
+            foreach (var w in new[] { new[] { "ZK" + Run, "M45" }, new[] { "QX" + Run, "N50" } })
+                Sql("insert into mes_main.dbo.config_workstation(wks_id,wks_desc,area_code,line_id,process_code) values (@p0,@p0,@p1,'L1',@p2)", w[0], Area, w[1]);
+            Visit(0, "ZK" + Run, "2020-05-01 09:00", 1); Visit(1, "ZK" + Run, "2020-05-01 09:10", 1); Visit(0, "QX" + Run, "2020-05-01 10:00", 1);
+            Func<byte[], object[][]> rows = x => { using (var p = new ExcelPackage(new MemoryStream(x))) { ExcelWorksheet s = p.Workbook.Worksheets.First();
+                return Enumerable.Range(2, s.Dimension.End.Row - 1).Select(r => Enumerable.Range(1, s.Dimension.End.Column).Select(k => s.Cells[r, k].Value is double d ? d.ToString(CultureInfo.InvariantCulture) : s.Cells[r, k].Value).ToArray()).ToArray(); } };
+
+            // Customer, sales order, work order, plan, layup (M15), framing, cleaning and the final grades counted.
+            object[] wo = rows(new Warehouse.Controllers.Report.ReportController().WOFinishStatusExcel(new List<string> { "Null", "Null", "Null", Wo, "Null" }).FileContents).Single();
+            Assert.Equal(new object[] { "C1", So, Wo, "5", "3", "2", "1", "A:2 B:3" }, new[] { 2, 3, 4, 7, 8, 9, 10, 13 }.Select(i => wo[i]));
+
+            // The sales order's defects from the 11th on: the fourth module's, at welding line L1.
+            object[][] stepper = rows(new Warehouse.Controllers.Report.ReportController().StepperComponentsExcel(new List<string> { "2020-03-11", "2020-03-12", So }).FileContents);
+            Assert.Equal(new object[] { Sn[3], "L1", "B6", "2020-03-11 02:30:00", "隐裂" }, stepper.Single());
         }
 
         [Fact]

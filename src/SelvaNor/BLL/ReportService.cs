@@ -171,7 +171,7 @@ namespace SelvaNor.BLL
 
         /// <summary>
         /// Work orders made between bt and et (creation date): their quantities, the modules that
-        /// passed lamination (M15), framing (M45) and cleaning (N50), the final grades counted
+        /// passed layup (M15), framing (M45) and cleaning (N50), the final grades counted
         /// ("A:10 B:2") and the mean measured power.
         /// </summary>
         public DataTable WOFinishStatusDT(string bt, string et, string customer, string wo, string saleorder)
