@@ -109,7 +109,7 @@ namespace Warehouse.WebApi
                 tcontainer.CustomerNo = Convert.ToString(para.shipmentinfo.CustomerNo);
                 tcontainer.DriveNo = Convert.ToString(para.shipmentinfo.DriveNo);
                 tcontainer.Driver = Convert.ToString(para.shipmentinfo.Driver);
-                tcontainer.DriverPhone = Convert.ToString(para.shipmentinfo.DrivePhone);
+                tcontainer.DriverPhone = Convert.ToString(para.shipmentinfo.DriverPhone);
                 tcontainer.DriveType = Convert.ToString(para.shipmentinfo.DriveType);
                 tcontainer.MaterialCompany = Convert.ToString(para.shipmentinfo.MaterialCompany);
                 tcontainer.shipmentuser = Convert.ToString(para.shipmentinfo.Shipmentuser);

@@ -158,6 +158,26 @@ namespace Warehouse.Tests
         }
 
         [Fact]
+        public void Station_lot_listing_filters_packed_modules_by_workshop_work_order_shift_and_serial()
+        {
+            // Two pallets of a packing station in a workshop of its own: the night one holds two modules.
+            string area = "B" + Run, wks = "BZ" + Run, wo = "WP" + Run;
+            Sql("insert into mes_main.dbo.config_workstation(wks_id,wks_desc,area_code,line_id,process_code) values (@p0,@p0,@p1,'L1','P10')", wks, area);
+            for (int p = 0; p < 2; p++)
+                Sql("insert into mes_main.dbo.pack_pallets(pallet_nbr,wks_id,workorder,pallet_status,shift_type) values (@p0,@p1,@p2,1,@p3)", "PB" + p + Run, wks, wo, 2 - p);
+            for (int i = 0; i < 3; i++)
+                Sql("insert into mes_main.dbo.assembly_status(serial_nbr,workorder,pallet_nbr,pack_date) values (@p0,@p1,@p2,'2020-03-10 22:00')", "P" + Run + "-" + i, wo, "PB" + (i / 2) + Run);
+            var filter = new { StartDTFlg = "Y", StartDateTime = "2020-03-10", EndDTFlg = "Y", EndDateTime = "2020-03-12", WorkShop = area, WorkOrder = wo, Banci = Night, Station = "P100" };
+            JToken rows = Post("EveryStationLotInfo/Station_capacity", filter);
+            Assert.Equal(new[] { "P" + Run + "-0", "P" + Run + "-1" }, rows.Skip(1).Select(r => (string)r["序列号"]).OrderBy(s => s));
+
+            // The full listing: nine station headers, and only the packed modules of the filter.
+            rows = Post("YieldByStationAndEqp/Station_capacity", new { filter.StartDTFlg, filter.StartDateTime, filter.EndDTFlg, filter.EndDateTime, WorkShop = area, WorkOrder = wo, ModuleID = "P" + Run + "-2" });
+            Assert.Equal(9, rows.Count(r => (string)r["EX"] == "+"));
+            Assert.Equal("包装 P" + Run + "-2", string.Join(";", rows.Where(r => (string)r["EX"] != "+").Select(r => r["站点"] + " " + r["序列号"])));
+        }
+
+        [Fact]
         public void Once_molding_rate_pivots_passes_and_good_modules_per_day()
         {
             JToken wks = Post("OnceMoldingRate/OnceMoldingRate", new { machine = Weld, workshop = Area, bt = "2020-03-10", et = "2020-03-12" })[0]["data"];

@@ -535,7 +535,7 @@ namespace Warehouse.Tests
                 MySql("insert into tcontainer(ContainerNo,State,count) values (@p0,'complete',1); insert into tcontainerpallet(ContainerNo,palletno,status) values (@p0,@p1,'complete')", container, pallet);
                 Assert.Equal("success", (string)Post("Shipment/Shipment", new { container, shipmentinfo = ShipmentInfo })["result"]);
                 Assert.Equal(3, Convert.ToInt32(MySql("select status from tstockinlog where palletno = @p0", pallet)));
-                Assert.Equal("Li", (string)MySql("select Driver from tcontainer where ContainerNo = @p0", container));
+                Assert.Equal("Li 139", (string)MySql("select concat(Driver, ' ', DriverPhone) from tcontainer where ContainerNo = @p0", container));
 
                 Assert.Equal("success", (string)Post("Permission/AddUser", new { username = user, displayname = "Wang", workshop = "M1", password = "pw", roleids = new int[0] })["status"]);
                 int userId = Convert.ToInt32(MySql("select UserId from tusers where Username = @p0", user));

@@ -78,16 +78,15 @@ namespace Warehouse.DAL.EveryStationLotInfo
                     {
 
 
-                        // Welding-type queries filter on assembly_status.workorder. In the packing
-                        // query b is pack_pallets, so the same b.WorkOrder_ID text there refers to
-                        // the pallet table.
+                        // Every query filters on b.workorder: assembly_status's, or in the packing
+                        // query pack_pallets'.
                         s1 += " and b.workorder = '" + SqlText(para.WorkOrder) + "'    ";
 
-                        d1 += " and b.WorkOrder_ID = '" + SqlText(para.WorkOrder) + "'    ";
+                        d1 += " and b.workorder = '" + SqlText(para.WorkOrder) + "'    ";
 
-                        e1 += " and b.WorkOrder_ID = '" + SqlText(para.WorkOrder) + "'    ";
+                        e1 += " and b.workorder = '" + SqlText(para.WorkOrder) + "'    ";
 
-                        p1 += " and b.WorkOrder_ID = '" + SqlText(para.WorkOrder) + "'    ";
+                        p1 += " and b.workorder = '" + SqlText(para.WorkOrder) + "'    ";
                     }
                     // A shift filter can only match rows that carry a shift. IV and EL rows have
                     // none, so they get an always-false condition and add no detail rows.
@@ -96,7 +95,7 @@ namespace Warehouse.DAL.EveryStationLotInfo
                         s1 += " and h.descriptions = '" + SqlText(para.Banci) + "'    ";
                         d1 += " and 1=2   ";
                         e1 += " and 1=2   ";
-                        p1 += " and and 1=2 = '" + SqlText(para.Banci) + "'    ";
+                        p1 += " and h.descriptions = '" + SqlText(para.Banci) + "'    ";
                     }
                 }
                 // Each station block is a header row ('+' in EX, station name, IsEx 'false',
@@ -189,7 +188,7 @@ namespace Warehouse.DAL.EveryStationLotInfo
                       on a.serial_nbr = b.serial_nbr
                      left join mes_main.dbo.config_workstation g
                      on a.wks_id = g.wks_id
-                       " + d1;
+                     where 1=1" + d1;
 
                 string u7 = @" select '+' EX ,'EL' 站点,'' 序列号,'' 操作人员,'' 车间,'' 班次,'' 设备,'' 过站时间,'false' IsEx,0 'RowCount' 
                       union all
@@ -199,7 +198,7 @@ namespace Warehouse.DAL.EveryStationLotInfo
                       on a.serial_nbr = b.serial_nbr
                      left join mes_main.dbo.config_workstation g
                      on a.wks_id = g.wks_id
-                      " + e1;
+                     where 1=1" + e1;
 
                 string u8 = @" select '+' EX ,'全检' 站点,'' 序列号,'' 操作人员,'' 车间,'' 班次,'' 设备,'' 过站时间,'false' IsEx,0 'RowCount'
                      union all
@@ -229,9 +228,8 @@ namespace Warehouse.DAL.EveryStationLotInfo
                                     left join mes_main.dbo.df_shift_type h
 
                                     on b.shift_type = h.shift_type
-                                   where b.pallet_status > '0'
-                                   group by b.wks_id,c.area_code ,a.serial_nbr,a.pallet_nbr,a.workorder,a.product_code,a.pack_date,h.descriptions
-                                   " + p1;
+                                   where b.pallet_status > '0'" + p1 + @"
+                                   group by b.wks_id,c.area_code ,a.serial_nbr,a.pallet_nbr,a.workorder,a.product_code,a.pack_date,h.descriptions";
 
                 // Station codes match the process_code literals in the queries above. IV and EL
                 // have no case, so they appear only in the full listing. Any unknown code falls
