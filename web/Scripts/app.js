@@ -3,18 +3,20 @@
 var root = document.documentElement.getAttribute('data-root') || '/';
 
 // The inputs of form f as the JSON body the routes read: "a.b" names nest, data-list inputs are
-// comma-separated arrays, data-json inputs are JSON, checkboxes are booleans, empty data-null inputs are null.
+// comma-separated arrays (trimmed; the data-list inputs of one name make one array), data-json inputs are JSON,
+// checkboxes are booleans (with a value: that value, or '' when unchecked), empty data-null inputs are null.
 function body(f) {
     var o = {};
     Array.prototype.forEach.call(f.elements, function (e) {
         if (!e.name) return;
+        var p = e.name.split('.'), t = o, k = p.pop();
+        for (var i = 0; i < p.length; i++) t = t[p[i]] = t[p[i]] || {};
         var v = e.type == 'checkbox' ? e.checked : e.value;
-        if (e.hasAttribute('data-list')) v = v ? v.split(',') : [];
+        if (e.type == 'checkbox' && e.hasAttribute('value')) v = v ? e.value : '';
+        if (e.hasAttribute('data-list')) v = (t[k] || []).concat(v ? v.split(',').map(function (s) { return s.trim(); }) : []);
         if (e.hasAttribute('data-json')) v = v ? JSON.parse(v) : null;
         if (e.hasAttribute('data-null') && v === '') v = null;
-        var p = e.name.split('.'), t = o;
-        for (var i = 0; i < p.length - 1; i++) t = t[p[i]] = t[p[i]] || {};
-        t[p[p.length - 1]] = v;
+        t[k] = v;
     });
     return o;
 }
@@ -39,6 +41,9 @@ function rows(a) {
 }
 
 function table(a) {
+    // An answer holding several lists (e.g. day and night plans) shows each under its name.
+    var ks = a && typeof a == 'object' && !Array.isArray(a) ? Object.keys(a).filter(function (k) { return Array.isArray(a[k]); }) : [];
+    if (ks.length > 1) return ks.map(function (k) { return '<h4>' + esc(k) + '</h4>' + table(a[k]); }).join('');
     var r = rows(a), h = '';
     if (!r && a && a.Message) return '<p>' + esc(a.Message + ' ' + (a.ExceptionMessage || a.MessageDetail || '')) + '</p>';
     if (!r) return '<pre>' + esc(JSON.stringify(a, null, 1)) + '</pre>';
