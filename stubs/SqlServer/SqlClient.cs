@@ -154,7 +154,38 @@ namespace SqlServer
             inner.Transaction = DbTransaction == null ? null : ((PgTransaction)DbTransaction).Inner;
             foreach (NpgsqlParameter p in inner.Parameters)
                 if (p.Value is string) p.NpgsqlDbType = NpgsqlDbType.Unknown;
+            foreach (NpgsqlParameter p in inner.Parameters)
+                if (p.Value is string && ((string)p.Value).Trim() == "") return Blanks(inner);
             return inner;
+        }
+
+        static readonly NpgsqlDbType[] Numbers = { NpgsqlDbType.Smallint, NpgsqlDbType.Integer, NpgsqlDbType.Bigint, NpgsqlDbType.Real, NpgsqlDbType.Double, NpgsqlDbType.Boolean };
+
+        // SQL Server converts a string compared with (or put into) a whole or floating number or a bit to that type, a
+        // blank one to 0; PostgreSQL types an untyped value by that use and refuses ''. The types it gives are asked first.
+        static NpgsqlCommand Blanks(NpgsqlCommand command)
+        {
+            using (var probe = new NpgsqlCommand(command.CommandText, command.Connection, command.Transaction))
+            {
+                // A failed look in a transaction is undone to a savepoint: running the text reports what is wrong with it.
+                if (command.Transaction != null) command.Transaction.Save("blanks");
+                try
+                {
+                    NpgsqlCommandBuilder.DeriveParameters(probe);
+                }
+                catch (Exception)
+                {
+                    if (command.Transaction != null) command.Transaction.Rollback("blanks");
+                    return command;
+                }
+                if (command.Transaction != null) command.Transaction.Release("blanks");
+                foreach (NpgsqlParameter d in probe.Parameters)
+                    foreach (NpgsqlParameter p in command.Parameters)
+                        if (p.Value is string && ((string)p.Value).Trim() == "" && Array.IndexOf(Numbers, d.NpgsqlDbType) >= 0
+                            && string.Equals(p.ParameterName.TrimStart('@', ':'), d.ParameterName.TrimStart('@', ':'), StringComparison.OrdinalIgnoreCase))
+                            p.Value = "0";
+            }
+            return command;
         }
 
         // The T-SQL to run: for a batch that ends in EXEC (@v), the text of @v, once the rest has run.

@@ -297,15 +297,22 @@ namespace SqlServer
             return Restore(s, lits);
         }
 
-        // The spelling of each name in the text: an alias after AS first, else the first time it is seen.
+        // The spelling of each name in the text: an alias (after AS, or after an expression and ending its select
+        // item, as in iv.ff FF,) first, else the first time it is seen.
         static Dictionary<string, string> Names(string sql)
         {
             var names = new Dictionary<string, string>();
+            var aliases = new HashSet<int>();
+            foreach (Match m in Regex.Matches(sql, @"(?<=([\w)\]""]+)\s+)(\[[^\]]+\]|""[^""]+""|[\p{L}_][\p{L}\p{N}_]*)(?=\s*(,|\bfrom\b|\binto\b|\bunion\b|\)|;|$))", I))
+            {
+                string prev = m.Groups[1].Value.ToLowerInvariant();
+                if (!NotBeforeAlias.Contains(prev) && prev != "from" && prev != "join" && prev != "update" && prev != "table") aliases.Add(m.Index);
+            }
             foreach (Match m in Regex.Matches(sql, @"(\bas\s+)?(?:\[([^\]]+)\]|""([^""]+)""|'((?:[^']|'')*)'|([\p{L}_][\p{L}\p{N}_]*))", RegexOptions.IgnoreCase))
             {
                 string n = m.Groups[2].Success ? m.Groups[2].Value : m.Groups[3].Success ? m.Groups[3].Value : m.Groups[4].Success ? m.Groups[4].Value : m.Groups[5].Value;
                 string k = n.ToLowerInvariant();
-                if (!names.ContainsKey(k) || m.Groups[1].Success) names[k] = n;
+                if (!names.ContainsKey(k) || m.Groups[1].Success || aliases.Contains(m.Index)) names[k] = n;
             }
             return names;
         }

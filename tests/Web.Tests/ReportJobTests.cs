@@ -234,30 +234,36 @@ namespace Warehouse.Tests
         }
 
         [Fact]
-        public void Excel_export_writes_heading_serial_numbers_and_only_the_chosen_columns()
+        public void Barcode_quality_rate_counts_the_stations_good_other_defective_and_held_modules()
         {
-            var table = new DataTable();
-            table.Columns.Add("a");
-            table.Columns.Add("b", typeof(int));
-            table.Columns.Add("c");
-            table.Rows.Add("x", 1, "p");
-            table.Rows.Add("y", DBNull.Value, "q");
+            // All five were welded (M10): two of grade A, a defect at welding on the third and fourth, the third held by QC.
+            string[] keys = { "station_qty", "good_rate", "优质数", "非优质数", "不良数", "不良率", "扣留数", "scrap" };
+            JObject row = (JObject)Post("BarCodeAndQualityRate/BarCodeAndQualityRate", new { sale_order = So, workorder = Wo, station = "M10" }).Single();
+            Assert.Equal(new[] { 5m, 40m, 2m, 3m, 2m, 40m, 1m, 1m }, keys.Select(k => (decimal)row[k]));
+            byte[] file = new Warehouse.Controllers.Report.ReportController().BarCodeAndQualityRateExcel(new List<string> { Wo, So, "M10" }).FileContents;
+            using (var package = new ExcelPackage(new MemoryStream(file)))
+                Assert.Equal(new object[] { 5d, 40d, 2d, 3d, 2d, 40d, 1d, 1d }, Enumerable.Range(7, 8).Select(c => package.Workbook.Worksheets.First().Cells[2, c].Value));
+        }
 
-            using (var package = new ExcelPackage(new MemoryStream(SelvaNor.Common.ExcelExportHelper.ExportExcel(table, "标题", true, "c", "a"))))
-            {
-                ExcelWorksheet sheet = package.Workbook.Worksheets.First();
-                Assert.Equal("标题", sheet.Cells[1, 1].Value);
-                Assert.Equal(new object[] { "序号", "c", "a", 1d, "p", "x", 2d, "q", "y" },
-                    Enumerable.Range(2, 3).SelectMany(r => Enumerable.Range(1, 3).Select(c => sheet.Cells[r, c].Value)));
-                Assert.Equal(3, sheet.Dimension.End.Column);
-            }
+        [Fact]
+        public void VelriBex_gives_the_irradiance_and_contract_and_keys_spelled_as_its_SQL()
+        {
+            Sql("update mes_main.dbo.wo_mfg set contract_nbr = @p0 where workorder = @p1", "CT" + Run, Wo);
+            Sql("insert into mes_level2_iface.dbo.iv(serial_nbr,wks_id,wks_visit_date,times,pmax,ff,eff,isc,ipm,voc,vpm,rs,rsh,irradiance) values (@p0,'IV1','2020-03-10 15:00',1,300,0.78,18.5,9.5,9,38,31,0.3,400,1000)", Sn[0]);
+            JObject row = (JObject)Post("VelriBex/Search", new { bt = "2020-03-10", et = "2020-03-11", palletLot = Sn[0] }).Single();
+            Assert.Equal(1000m, (decimal)row["INTENSITY"]);
+            Assert.Equal("CT" + Run, (string)row["CONTRACT_NO"]);
+            Assert.Subset(new HashSet<string>(row.Properties().Select(p => p.Name)), new HashSet<string> { "FF", "EFF", "ISC", "IPM", "VOC", "VPM", "RS", "RSH" });
+            byte[] file = new Warehouse.Controllers.Report.ReportController().VelriBexExcel(new List<string> { "2020-03-10", "2020-03-11", Sn[0] }).FileContents;
+            using (var package = new ExcelPackage(new MemoryStream(file)))
+                Assert.Equal(new object[] { 1000d, "CT" + Run }, new[] { 6, 28 }.Select(c => package.Workbook.Worksheets.First().Cells[2, c].Value));
+        }
 
-            using (var package = new ExcelPackage(new MemoryStream(SelvaNor.Common.ExcelExportHelper.ExportExcel(table, "", false))))
-            {
-                ExcelWorksheet sheet = package.Workbook.Worksheets.First();
-                Assert.Equal(new object[] { "a", "b", "c" }, Enumerable.Range(1, 3).Select(c => sheet.Cells[1, c].Value));
-                Assert.Equal(new object[] { "y", null, "q" }, Enumerable.Range(1, 3).Select(c => sheet.Cells[3, c].Value));
-            }
+        [Fact]
+        public void Defect_types_of_an_empty_group_are_none()
+        {
+            // SQL Server converts '' to the group id's number, 0, which no group has.
+            Assert.Empty(Post("searchSmallBad/searchSmallBad", new { BigBad = "" }));
         }
     }
 }

@@ -18,10 +18,10 @@ namespace Warehouse.DAL.Report
                 ReportDal rd = new ReportDal();
                 string l = rd.List("pl", palletLot);
                 string sql = @"select convert(varchar(100), iv.wks_visit_date, 120) TTIME, iv.serial_nbr LOT_NUM, ast.workorder WORK_ORDER_NO, iv.wks_id DEVICENUM, iv.env_temp AMBIENTTEMP,
-  null INTENSITY, iv.ff FF, iv.eff EFF, iv.pmax PM, iv.isc ISC, iv.ipm IPM, iv.voc VOC, iv.vpm VPM, iv.surf_temp SENSORTEMP, eff.attr_value VC_CELLEFF,
+  iv.irradiance INTENSITY, iv.ff FF, iv.eff EFF, iv.pmax PM, iv.isc ISC, iv.ipm IPM, iv.voc VOC, iv.vpm VPM, iv.surf_temp SENSORTEMP, eff.attr_value VC_CELLEFF,
   cast(iv.pmax * 100 / nullif(" + ReportDal.Theory + @", 0) as numeric(18,2)) DEC_CTM, iv.rs RS, iv.rsh RSH, ms.descriptions SUPPLIER_NAME, ast.final_grade RESULT,
   cp.mod_spec_desc TYPE, iv.times IV_TEST_KEY, ast.pallet_nbr PALLET_NO, ast.power_grade PRO_LEVEL, ast.current_grade CIR_NO, wm.sale_order SALE_ORDER_NO,
-  ast.product_code MODEL_NAME, null CONTRACT_NO, wm.customer CUSTOMER_NAME
+  ast.product_code MODEL_NAME, wm.contract_nbr CONTRACT_NO, wm.customer CUSTOMER_NAME
   from mes_level2_iface.dbo.iv iv
   join mes_main.dbo.assembly_status ast on ast.serial_nbr = iv.serial_nbr
   join mes_main.dbo.wo_mfg wm on wm.workorder = ast.workorder

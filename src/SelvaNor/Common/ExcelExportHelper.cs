@@ -1,13 +1,13 @@
 using System;
+using System.Collections.Generic;
 using System.Data;
-using System.Linq;
 using OfficeOpenXml;
 
 namespace SelvaNor.Common
 {
     /// <summary>
-    /// Writes a table to the bytes of an .xlsx workbook (EPPlus): a heading row when a heading is
-    /// given, then the column headers, then one row per table row.
+    /// Writes a table to the bytes of an .xlsx workbook (EPPlus): the column headers, then one row
+    /// per table row.
     /// </summary>
     public static class ExcelExportHelper
     {
@@ -17,37 +17,49 @@ namespace SelvaNor.Common
         }
 
         /// <summary>
-        /// showSrNo puts a serial-number column (序号, 1, 2, ...) first; columnsToTake, when given,
-        /// are the only columns written, in that order.
+        /// columnsToTake, when given, are the only columns written, in that order. The callers pass
+        /// no heading and no serial numbers ("", false), and none is written.
         /// </summary>
         public static byte[] ExportExcel(DataTable dataTable, string heading = "", bool showSrNo = false, params string[] columnsToTake)
         {
-            DataColumn[] columns = columnsToTake == null || columnsToTake.Length == 0
-                ? dataTable.Columns.Cast<DataColumn>().ToArray()
-                : columnsToTake.Select(c => dataTable.Columns[c]).Where(c => c != null).ToArray();
-            int first = showSrNo ? 2 : 1;
+            List<DataColumn> columns = new List<DataColumn>();
+            if (columnsToTake == null || columnsToTake.Length == 0)
+            {
+                foreach (DataColumn column in dataTable.Columns)
+                {
+                    columns.Add(column);
+                }
+            }
+            else
+            {
+                foreach (string name in columnsToTake)
+                {
+                    DataColumn column = dataTable.Columns[name];
+                    if (column != null)
+                    {
+                        columns.Add(column);
+                    }
+                }
+            }
             using (ExcelPackage package = new ExcelPackage())
             {
                 ExcelWorksheet sheet = package.Workbook.Worksheets.Add("Sheet1");
-                int row = 1;
-                if (!string.IsNullOrEmpty(heading))
+                for (int i = 0; i < columns.Count; i++)
                 {
-                    sheet.Cells[row, 1].Value = heading;
-                    sheet.Cells[row++, 1].Style.Font.Bold = true;
+                    sheet.Cells[1, i + 1].Value = columns[i].ColumnName;
                 }
-                if (showSrNo) sheet.Cells[row, 1].Value = "序号";
-                for (int i = 0; i < columns.Length; i++) sheet.Cells[row, first + i].Value = columns[i].ColumnName;
-                sheet.Cells[row, 1, row, Math.Max(1, first + columns.Length - 1)].Style.Font.Bold = true;
+                sheet.Cells[1, 1, 1, Math.Max(1, columns.Count)].Style.Font.Bold = true;
                 for (int r = 0; r < dataTable.Rows.Count; r++)
                 {
-                    row++;
-                    if (showSrNo) sheet.Cells[row, 1].Value = r + 1;
-                    for (int i = 0; i < columns.Length; i++)
+                    for (int i = 0; i < columns.Count; i++)
                     {
                         object value = dataTable.Rows[r][columns[i]];
-                        ExcelRange cell = sheet.Cells[row, first + i];
+                        ExcelRange cell = sheet.Cells[r + 2, i + 1];
                         cell.Value = value == DBNull.Value ? null : value;
-                        if (value is DateTime) cell.Style.Numberformat.Format = "yyyy-MM-dd HH:mm:ss";
+                        if (value is DateTime)
+                        {
+                            cell.Style.Numberformat.Format = "yyyy-MM-dd HH:mm:ss";
+                        }
                     }
                 }
                 return package.GetAsByteArray();

@@ -286,17 +286,22 @@ namespace SelvaNor.DAL
                 + " order by ast.serial_nbr";
         }
 
-        //生码与优质率：站点过站数、A 级占比、报废
+        //生码与优质率：站点过站数、A 级占比；过站组件中优质（A、Q0）与非优质数、在该站有不良记录的数及其占比、QC 扣留数；报废
         public string BarCodeAndQualityRateSql(string sale_order, string workorder, string station)
         {
+            const string good = "count(distinct case when c.final_grade in ('A', 'Q0') then a.serial_nbr end)";
             return @"select e.descriptions workshop, wm.sale_order, wm.customer, wm.workorder, wm.plan_qty, wm.sn_qty, count(distinct a.serial_nbr) station_qty,
-  cast(count(distinct case when c.final_grade in ('A', 'Q0') then a.serial_nbr end) * 100.0 / nullif(count(distinct a.serial_nbr), 0) as numeric(18,2)) good_rate,
+  cast(" + good + @" * 100.0 / nullif(count(distinct a.serial_nbr), 0) as numeric(18,2)) good_rate,
+  " + good + " 优质数, count(distinct a.serial_nbr) - " + good + @" 非优质数, count(distinct df.serial_nbr) 不良数,
+  cast(count(distinct df.serial_nbr) * 100.0 / nullif(count(distinct a.serial_nbr), 0) as numeric(18,2)) 不良率, count(distinct h.serial_nbr) 扣留数,
   count(distinct case when c.serial_status = 'S' then c.serial_nbr end) scrap
   from mes_main.dbo.wo_mfg wm
   left join mes_main.dbo.df_areas e on wm.area_code = e.area_code
   left join mes_main.dbo.assembly_status c on c.workorder = wm.workorder
   left join (select distinct t.serial_nbr from mes_main.dbo.trace_workstation_visit t join mes_main.dbo.config_workstation b on t.wks_id = b.wks_id
     where 1=1" + New() + And("b.process_code = @station", "station", station) + @") a on a.serial_nbr = c.serial_nbr
+  left join (select distinct d.serial_nbr from mes_main.dbo.defects d where 1=1" + And("d.process_code = @station", "station", station) + @") df on df.serial_nbr = a.serial_nbr
+  left join (select distinct q.serial_nbr from mes_main.dbo.qc_visit q where q.visit_type = 'H') h on h.serial_nbr = a.serial_nbr
   where 1=1" + And("wm.sale_order = @sale_order", "sale_order", sale_order) + And("wm.workorder = @workorder", "workorder", workorder)
                 + " group by e.descriptions, wm.sale_order, wm.customer, wm.workorder, wm.plan_qty, wm.sn_qty order by wm.workorder";
         }
