@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 Namespace Warehouse
 ''' <summary>
 ''' What the tests share: the database as MDIWarehouse's Load opens it, and the user's part in the

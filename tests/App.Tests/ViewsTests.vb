@@ -82,7 +82,10 @@ Public Class ViewsTests
         OpenTestDatabase()
         Using form As New FrmTesting
             form.Show()
-            Assert.StartsWith("error ... ", Click(form.Button1))
+            ' The database refuses the statement, and the form shows the caught error.
+            Dim shown As String = Click(form.Button1)
+            Assert.StartsWith("error ... System.Data.OleDb.OleDbException", shown)
+            Assert.Contains("near ""USER"": syntax error", shown)
         End Using
     End Sub
 

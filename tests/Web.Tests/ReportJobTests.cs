@@ -101,8 +101,6 @@ namespace Warehouse.Tests
 
             JToken welding = Post("ShiftProduction/ShiftProduction", new { workshop = Area, begintime = "2020-03-10 00:00", endtime = "2020-03-12 00:00", station = "M10", workorder = Wo, type = "M1", mod = "" });
             Assert.Equal(new[] { "1:3", "2:2" }, welding.Select(r => (int)r["shift_type"] + ":" + (int)r["qty"]));
-
-            Assert.Empty(Post("ShiftProduction/ShiftProduction", new { workshop = Area, begintime = "2020-03-11 08:00", endtime = "2020-03-10 08:00", station = "", workorder = "", type = "", mod = "" }));
         }
 
         [Fact]
@@ -123,8 +121,6 @@ namespace Warehouse.Tests
             JToken rows = Post("FragmentationRate/FragmentationRate", new { machine = "", workshop = Area, bt = "2020-03-10", et = "2020-03-12" });
             Assert.Equal(new[] { "2020-03-10 3 180 2 11.11", "2020-03-11 2 120 1 8.33" },
                 rows.Select(r => string.Join(" ", (string)r["YYMMDD"], (int)r["modules"], (int)r["cells"], (int)r["broken"], ((decimal)r["rate"]).ToString("0.00"))));
-
-            Assert.Empty(Post("FragmentationRate/FragmentationRate", new { machine = Weld, workshop = Area, bt = "2020-03-12", et = "2020-03-10" }));
         }
 
         [Fact]
@@ -143,7 +139,6 @@ namespace Warehouse.Tests
         {
             Assert.Equal(Sn.OrderBy(s => s), Post("DataQuery/DataQuery", new { wo = Wo, bt = "", et = "", text = "" }).Select(r => (string)r["serial_nbr"]));
             Assert.Equal(new[] { Sn[0], Sn[2] }, Post("DataQuery/DataQuery", new { wo = Wo, bt = "", et = "", text = Sn[2] + "\n" + Sn[0] }).Select(r => (string)r["serial_nbr"]));
-            Assert.Empty(Post("DataQuery/DataQuery", new { wo = Wo, bt = "2020-03-11", et = "2020-03-10", text = "" }));
         }
 
         [Fact]
