@@ -152,11 +152,19 @@ namespace SqlServer
             inner.CommandText = TSql.ToPostgres(CommandType == CommandType.StoredProcedure ? "EXEC " + text : text, out names);
             inner.Connection = connection.Inner;
             inner.Transaction = DbTransaction == null ? null : ((PgTransaction)DbTransaction).Inner;
+            bool blanks = false;
             foreach (NpgsqlParameter p in inner.Parameters)
-                if (p.Value is string) p.NpgsqlDbType = NpgsqlDbType.Unknown;
-            foreach (NpgsqlParameter p in inner.Parameters)
-                if (p.Value is string && ((string)p.Value).Trim() == "") return Blanks(inner);
-            return inner;
+                if (p.Value is string)
+                {
+                    p.NpgsqlDbType = NpgsqlDbType.Unknown;
+                    blanks |= Blank(p);
+                }
+            return blanks ? Blanks(inner) : inner;
+        }
+
+        static bool Blank(NpgsqlParameter p)
+        {
+            return p.Value is string && ((string)p.Value).Trim() == "";
         }
 
         static readonly NpgsqlDbType[] Numbers = { NpgsqlDbType.Smallint, NpgsqlDbType.Integer, NpgsqlDbType.Bigint, NpgsqlDbType.Real, NpgsqlDbType.Double, NpgsqlDbType.Boolean };
@@ -181,7 +189,7 @@ namespace SqlServer
                 if (command.Transaction != null) command.Transaction.Release("blanks");
                 foreach (NpgsqlParameter d in probe.Parameters)
                     foreach (NpgsqlParameter p in command.Parameters)
-                        if (p.Value is string && ((string)p.Value).Trim() == "" && Array.IndexOf(Numbers, d.NpgsqlDbType) >= 0
+                        if (Blank(p) && Array.IndexOf(Numbers, d.NpgsqlDbType) >= 0
                             && string.Equals(p.ParameterName.TrimStart('@', ':'), d.ParameterName.TrimStart('@', ':'), StringComparison.OrdinalIgnoreCase))
                             p.Value = "0";
             }
