@@ -12,7 +12,8 @@ Public Class FrmLieferantUpdateTests
             list.txtLieferantNr.Text = nr
             list.txtLieferantName.Text = "Alt"
             list.cmdSave.PerformClick()
-            Dim id As String = GridRows(list.dgLieferant, "LieferantNr", nr).Single().Cells("LieferantID").Value.ToString
+            Dim row As DataGridViewRow = GridRows(list.dgLieferant, "LieferantNr", nr).Single()
+            Dim id As String = row.Cells("LieferantID").Value.ToString
 
             Dim shownNr As String = Nothing
             AddHandler timer.Tick, Sub()
@@ -26,7 +27,6 @@ Public Class FrmLieferantUpdateTests
                                        Next
                                    End Sub
             timer.Start()
-            Dim row As DataGridViewRow = GridRows(list.dgLieferant, "LieferantNr", nr).Single()
             list.dgLieferant.CurrentCell = row.Cells("LieferantNr")
             GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(list.dgLieferant, {New DataGridViewCellEventArgs(list.dgLieferant.CurrentCell.ColumnIndex, row.Index)})
 

@@ -5,7 +5,6 @@ using System.Reflection;
 using System.Threading.Tasks;
 using System.Text;
 using System.Web;
-using System.Web.Http;
 using System.Web.Mvc;
 using System.Web.Routing;
 using System.Web.Security;
@@ -17,19 +16,10 @@ namespace Warehouse.Tests
 {
     public class AccountLoginTests
     {
-        // The site's own Web API registration, as Application_Start runs it, served in memory.
-        private static HttpClient Client()
-        {
-            var config = new HttpConfiguration();
-            Global.Register(config);
-            config.EnsureInitialized();
-            return new HttpClient(new HttpServer(config)) { BaseAddress = new System.Uri("http://localhost/") };
-        }
-
         [Fact]
         public async Task Login_without_a_licence_key_is_refused()
         {
-            using (var client = Client())
+            using (var client = WarehouseJobTests.Serve())
             {
                 var body = new StringContent("{\"username\":\"admin\",\"password\":\"admin\"}", Encoding.UTF8, "application/json");
                 var response = await client.PostAsync("api/Account/Login", body);

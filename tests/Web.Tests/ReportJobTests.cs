@@ -1,13 +1,8 @@
 using System;
 using System.Collections.Generic;
-using System.Data;
 using System.Globalization;
 using System.IO;
 using System.Linq;
-using System.Net.Http;
-using System.Text;
-using System.Web.Http;
-using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
 using OfficeOpenXml;
 using Xunit;
@@ -21,7 +16,6 @@ namespace Warehouse.Tests
     /// </summary>
     public class ReportJobTests
     {
-        private static readonly HttpClient Client;
         private static readonly string Run = DateTime.Now.ToString("ddHHmmssfff");
         private static readonly string Area = "A" + Run, Wo = "WO" + Run, So = "SO" + Run, Weld = "HJ" + Run, Part = "CELL" + Run;
         private static readonly string[] Sn = Enumerable.Range(1, 5).Select(i => "R" + Run + "-" + i).ToArray();
@@ -29,13 +23,6 @@ namespace Warehouse.Tests
 
         static ReportJobTests()
         {
-            SqlServer.Registration.Register();
-            var config = new HttpConfiguration();
-            Global.Register(config);
-            config.IncludeErrorDetailPolicy = IncludeErrorDetailPolicy.Always;
-            config.EnsureInitialized();
-            Client = new HttpClient(new HttpServer(config)) { BaseAddress = new Uri("http://localhost/") };
-
             foreach (var s in new[] { new object[] { 1, "白班" }, new object[] { 2, "夜班" } })
                 Sql("insert into mes_main.dbo.df_shift_type(shift_type,descriptions) select @p0,@p1 where not exists (select 1 from mes_main.dbo.df_shift_type where shift_type = @p0)", s);
             Day = (string)Sql("select descriptions from mes_main.dbo.df_shift_type where shift_type = 1");
@@ -83,14 +70,7 @@ namespace Warehouse.Tests
 
         private static object Sql(string sql, params object[] values) => WarehouseJobTests.Sql(sql, values);
 
-        private static JToken Post(string route, object body)
-        {
-            var content = new StringContent(JsonConvert.SerializeObject(body), Encoding.UTF8, "application/json");
-            HttpResponseMessage response = Client.PostAsync("api/" + route, content).Result;
-            string text = response.Content.ReadAsStringAsync().Result;
-            Assert.True(response.IsSuccessStatusCode, text);
-            return JToken.Parse(text);
-        }
+        private static JToken Post(string route, object body) => WarehouseJobTests.RouteAnswer(route, body);
 
         [Fact]
         public void Shift_production_counts_the_modules_of_each_shift_in_the_range()

@@ -2,11 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Configuration;
 using System.Linq;
-using System.Net.Http;
-using System.Text;
-using System.Web.Http;
 using MySql.Data.MySqlClient;
-using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
 using Xunit;
 
@@ -18,7 +14,6 @@ namespace Warehouse.Tests
     /// </summary>
     public class ReportRouteTests
     {
-        private static readonly HttpClient Client;
         private static readonly string Run = DateTime.Now.ToString("ddHHmmssfff");
         private static readonly string Area = "B" + Run, Wo = "WB" + Run, So = "SB" + Run, Weld = "HJJ" + Run, Layup = "DC" + Run, IvWks = "IV" + Run,
             Product = "PB" + Run, Cust = "CU" + Run, Part = "CB" + Run, Sup = "SUP" + Run, P1 = "PA" + Run, P2 = "PC" + Run, Box = "CN" + Run, Stock = "ST" + Run, Loc = "K" + Run;
@@ -27,13 +22,6 @@ namespace Warehouse.Tests
 
         static ReportRouteTests()
         {
-            Sql("select 1"); // WarehouseJobTests' static constructor sets up the configuration and providers first.
-            var config = new HttpConfiguration();
-            Global.Register(config);
-            config.IncludeErrorDetailPolicy = IncludeErrorDetailPolicy.Always;
-            config.EnsureInitialized();
-            Client = new HttpClient(new HttpServer(config)) { BaseAddress = new Uri("http://localhost/") };
-
             foreach (var s in new[] { new object[] { 1, "白班" }, new object[] { 2, "夜班" } })
                 Sql("insert into mes_main.dbo.df_shift_type(shift_type,descriptions) select @p0,@p1 where not exists (select 1 from mes_main.dbo.df_shift_type where shift_type = @p0)", s);
             string[][] steps = { new[] { "M10", "焊接", "1" }, new[] { "M15", "叠层", "2" }, new[] { "P10", "包装", "3" } };
@@ -125,14 +113,7 @@ namespace Warehouse.Tests
             }
         }
 
-        private static JToken Post(string route, object body = null)
-        {
-            var content = new StringContent(JsonConvert.SerializeObject(body ?? new { }), Encoding.UTF8, "application/json");
-            HttpResponseMessage response = Client.PostAsync("api/" + route, content).Result;
-            string text = response.Content.ReadAsStringAsync().Result;
-            Assert.True(response.IsSuccessStatusCode, text);
-            return JToken.Parse(text);
-        }
+        private static JToken Post(string route, object body = null) => WarehouseJobTests.RouteAnswer(route, body ?? new { });
 
         private static string[] Col(IEnumerable<JToken> rows, string key) => rows.Select(r => (string)r[key]).ToArray();
 

@@ -29,7 +29,7 @@ namespace Warehouse.Tests
     /// </summary>
     public class WarehouseJobTests
     {
-        private static readonly HttpClient Client;
+        private static readonly HttpClient Client, Routes;
         private static readonly string Run = DateTime.Now.ToString("ddHHmmssfff");
         private static readonly string Product = "PR" + Run, Workorder = "WO" + Run, BarType = "mono" + Run;
         private static int seq;
@@ -45,15 +45,33 @@ namespace Warehouse.Tests
                 Activator.CreateInstance(typeof(ConfigurationManager).Assembly.GetType("System.Configuration.ClientConfigurationSystem"), true));
             typeof(DbProviderFactories).GetField("_initState", Private).SetValue(null, System.Data.ConnectionState.Closed);
             SqlServer.Registration.Register();
-            var config = new HttpConfiguration();
-            Global.Register(config);
-            config.IncludeErrorDetailPolicy = IncludeErrorDetailPolicy.Always;
-            config.Filters.Add(new SignedIn());
-            config.EnsureInitialized();
-            Client = new HttpClient(new HttpServer(config)) { BaseAddress = new Uri("http://localhost/") };
+            Client = Serve(new SignedIn());
+            Routes = Serve();
             object source = Sql("insert into mes_main.dbo.df_source(source_group_name,source_desc) values ('CRYS_TYPE',@p0) returning source_id", BarType);
             Sql("insert into mes_main.dbo.config_products(product_code,cell_qty,crys_type_id,mod_spec_id) values (@p0,60,@p1,2)", Product, source);
             Sql("insert into mes_main.dbo.wo_mfg(workorder,product_code,customer) values (@p0,@p1,'C1')", Workorder, Product);
+        }
+
+        // The site's Web API routes as Global.Register sets them up (with filters of the test's own),
+        // served in memory.
+        internal static HttpClient Serve(params IFilter[] filters)
+        {
+            var config = new HttpConfiguration();
+            Global.Register(config);
+            config.IncludeErrorDetailPolicy = IncludeErrorDetailPolicy.Always;
+            config.Filters.AddRange(filters);
+            config.EnsureInitialized();
+            return new HttpClient(new HttpServer(config)) { BaseAddress = new Uri("http://localhost/") };
+        }
+
+        // A route's answer to the report tests, with no user signed in; an error status fails the test.
+        internal static JToken RouteAnswer(string route, object body)
+        {
+            var content = new StringContent(JsonConvert.SerializeObject(body), Encoding.UTF8, "application/json");
+            HttpResponseMessage response = Routes.PostAsync("api/" + route, content).Result;
+            string text = response.Content.ReadAsStringAsync().Result;
+            Assert.True(response.IsSuccessStatusCode, text);
+            return JToken.Parse(text);
         }
 
         private static string Key(string prefix) { return prefix + Run + "_" + (++seq); }
