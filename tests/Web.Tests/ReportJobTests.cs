@@ -218,6 +218,10 @@ namespace Warehouse.Tests
             byte[] file = new Warehouse.Controllers.Report.ReportController().BarCodeAndQualityRateExcel(new List<string> { Wo, So, "M10" }).FileContents;
             using (var package = new ExcelPackage(new MemoryStream(file)))
                 Assert.Equal(new object[] { 5d, 40d, 2d, 3d, 2d, 40d, 1d, 1d }, Enumerable.Range(7, 8).Select(c => package.Workbook.Worksheets.First().Cells[2, c].Value));
+            // A work order with no rows still gives the headings, and only them.
+            file = new Warehouse.Controllers.Report.ReportController().BarCodeAndQualityRateExcel(new List<string> { "none" + Run, So, "M10" }).FileContents;
+            using (var package = new ExcelPackage(new MemoryStream(file)))
+                Assert.Equal(new object[] { "优质数", "非优质数", "不良数", "不良率", "扣留数", "报废", null }, Enumerable.Range(9, 6).Select(c => package.Workbook.Worksheets.First().Cells[1, c].Value).Append(package.Workbook.Worksheets.First().Cells[2, 1].Value));
         }
 
         [Fact]

@@ -429,11 +429,14 @@ namespace Warehouse.Tests
         [Fact]
         public void W20_condition_keys_saved_for_loading_and_stock_in_are_read_back()
         {
-            Post("CloseCondition/UpdateLCLInfo", new { LCLcondition = new { powerGrade = "cbxPowerL", currentGrade = "", color = "", finalGrade = "", cellQty = "", barType = "", moduleSpec = "" } });
+            Func<long> loadingRows = () => Convert.ToInt64(Sql("select count(*) from wh.dbo.closeconditions where category = @p0", "拼柜"));
+            long before = loadingRows();
+            Assert.Equal("更新成功", (string)Post("CloseCondition/UpdateLCLInfoNew", new { SelectKg = new[] { "功率", "颜色" } })["Data"]);
+            Assert.Equal(before + 1, loadingRows());
             Post("CloseCondition/UpdatePUTInfo", new { PUTcondition = new { powerGrade = "", currentGrade = "cbxIpmP", color = "", finalGrade = "", cellQty = "", barType = "", moduleSpec = "" } });
 
             JToken loading = Post("CloseCondition/SearchConsolidationInfo")["Data"]["data"], stockIn = Post("CloseCondition/SearchStorageInfo")["Data"]["data"];
-            Assert.Equal(new[] { "功率" }, loading.Where(k => (bool)k["value"]).Select(k => (string)k["key"]));
+            Assert.Equal(new[] { "功率", "颜色" }, loading.Where(k => (bool)k["value"]).Select(k => (string)k["key"]));
             Assert.Equal(new[] { "电流" }, stockIn.Where(k => (bool)k["value"]).Select(k => (string)k["key"]));
             Assert.Equal("cbxIpmP", (string)Post("CloseCondition/SearchInfo")["dataP"][0]["current_grade"]);
         }

@@ -1,4 +1,4 @@
-// Shared script of the pages: posts a form's inputs to an API route and shows the rows it answers,
+// Shared script of the pages: posts a form's inputs to an API route and shows the rows and texts it answers,
 // opens the Excel exports, and fills the layout's user name and menu.
 var root = document.documentElement.getAttribute('data-root') || '/';
 
@@ -58,6 +58,16 @@ function table(a) {
     return h + '</table><p>' + r.length + ' 行</p>';
 }
 
+// The texts beside the first array of an answer (e.g. each pallet's outcome, joined by |), one per line.
+function texts(a) {
+    if (!a || typeof a != 'object' || Array.isArray(a)) return '';
+    var ks = Object.keys(a);
+    if (ks.some(function (k) { return Array.isArray(a[k]); }))
+        return ks.filter(function (k) { return a[k] && typeof a[k] == 'string'; }).map(function (k) { return '<p>' + esc(a[k]).split('|').join('<br>') + '</p>'; }).join('');
+    for (var i = 0; i < ks.length; i++) { var t = texts(a[ks[i]]); if (t) return t; }
+    return '';
+}
+
 function esc(s) { return String(s).replace(/[&<>]/g, function (c) { return { '&': '&amp;', '<': '&lt;', '>': '&gt;' }[c]; }); }
 
 function form(e) { return e.form || e.closest('form'); }
@@ -68,7 +78,7 @@ function q(e, route, m) {
     var out = f.nextElementSibling;
     if (!out || out.className != 'out') { out = document.createElement('div'); out.className = 'out'; f.parentNode.insertBefore(out, f.nextSibling); }
     out.textContent = '…';
-    post(route, body(f), m).then(function (a) { out.innerHTML = table(a); }, function (e) { out.textContent = e; });
+    post(route, body(f), m).then(function (a) { out.innerHTML = table(a) + texts(a); }, function (e) { out.textContent = e; });
     return false;
 }
 

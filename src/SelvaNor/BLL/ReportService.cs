@@ -281,7 +281,8 @@ namespace SelvaNor.BLL
 
         public DataTable BarCodeAndQualityRateDT(string workorder, string sale_order, string station)
         {
-            return Table(new BarCodeAndQualityRateDal().BarCodeAndQualityRate(N(sale_order), N(workorder), N(station)), 14);
+            return Table(new BarCodeAndQualityRateDal().BarCodeAndQualityRate(N(sale_order), N(workorder), N(station)), 14,
+                "workshop sale_order customer workorder plan_qty sn_qty station_qty good_rate 优质数 非优质数 不良数 不良率 扣留数 scrap");
         }
 
         public DataTable BatchRateDT(string workshop, string workorder, string sale_order)

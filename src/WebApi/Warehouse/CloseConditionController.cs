@@ -168,6 +168,7 @@ namespace Warehouse.WebApi.Warehouse
             try
             {
                 dynamic cdi = new System.Dynamic.ExpandoObject();
+                cdi.powerGrade = cdi.currentGrade = cdi.color = cdi.cellQty = cdi.barType = cdi.moduleSpec = cdi.finalGrade = "";
                 var list = model.SelectKg.ToList();
                 if (list.Contains("功率")){
                     cdi.powerGrade = "cbxPowerL";
@@ -207,7 +208,7 @@ namespace Warehouse.WebApi.Warehouse
                
                 cdi.createtime = DateTime.Now;
                 cdi.operatorr = System.Web.HttpContext.Current.Request.Cookies["userid"].Value;
-
+                DT.UpdateLCLCondition(cdi);
                 return Success("更新成功");
             }
             catch (Exception ex)
