@@ -23,6 +23,7 @@ namespace Warehouse.DAL.DelContainer
             using (whMSModel context =new whMSModel())
             {
                 string Container = context.tcontainerpallets.Where(a => a.palletno== Pallet).FirstOrDefault().containerno;
+                string user = HttpContext.Current.Request.Cookies["userid"].Value;
            context.tcontainerpallets.Where(a => a.palletno== Pallet).Delete();
            context.tcontainers.Where(a => a.containerno == Container).Update(x => new tcontainer() { state = "doing" });
           context.tcontainerpallets.Where(a => a.containerno == Container).Update(x => new tcontainerpallet() { status = "doing" });
@@ -34,13 +35,13 @@ namespace Warehouse.DAL.DelContainer
               int LocationId = stock.FirstOrDefault().storagelocationid;
               stock.Update(x => new tstockinlog() { status = -1 });
               List<treturnstocklog> returnlogs = new List<treturnstocklog>();
-              returnlogs.Add(new treturnstocklog() { pallet = Pallet, storagelocationid = LocationId, createtime = DateTime.Now, createuser = HttpContext.Current.Request.Cookies["userid"].Value });
+              returnlogs.Add(new treturnstocklog() { pallet = Pallet, storagelocationid = LocationId, createtime = DateTime.Now, createuser = user });
               new ReturnStockMSDal().ReturnStockLog(returnlogs);
               new StockInMSDal().UpdatePalletStatus(1, Pallet);
               //库位上已没有在库栈板时释放库位
               context.tlocationconditions.Where(a => !context.tstockinlogs.Where(b => b.status == 2 && b.storagelocationid == LocationId).Any() && a.storagelocationid == LocationId).Update(x => new tlocationcondition() { status = "N" });
           }
-          context.tdelcontainerlogs.Add(new tdelcontainerlog() { container = Container, pallet = Pallet, createtime = DateTime.Now, createuser = HttpContext.Current.Request.Cookies["userid"].Value });
+          context.tdelcontainerlogs.Add(new tdelcontainerlog() { container = Container, pallet = Pallet, createtime = DateTime.Now, createuser = user });
               context.SaveChanges();
             }
         }
