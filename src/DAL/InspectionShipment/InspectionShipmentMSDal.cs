@@ -14,7 +14,7 @@ namespace Warehouse.DAL.InspectionShipment
             using (whMSModel context = new whMSModel())
             {
                 var container = context.tcontainers.Where(a => a.containerno == Container);
-                if (container == null)
+                if (!container.Any())
                 {
                     return false;
                 }
