@@ -181,9 +181,9 @@ where a.id = (select max(id) from tstockinlog where palletno = '{0}' )", SqlText
         ,[frame] as containerframe
         ,[jbox] as containerjbox
         ,[bartype] as containerbartype
-	    ,case when bartype=null then f.crys_type_value else bartype end as containerbartypevalue
+	    ,case when bartype is null then f.crys_type_value else bartype end as containerbartypevalue
         ,[modulespec] as containermodulespec
-		,case when modulespec =null then f.mod_spec_value else modulespec end containermodulespecvalue
+		,case when modulespec is null then f.mod_spec_value else modulespec end containermodulespecvalue
 from mes_main.dbo.pack_pallets e  
 left join wh.dbo.tcontainerpallet a  on a.palletno = e.pallet_nbr
 left join mes_main.dbo.config_products f on e.product_code=f.product_code
