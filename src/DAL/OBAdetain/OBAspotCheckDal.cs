@@ -568,6 +568,7 @@ group by
             {
                 condition += "and pallet_nbr  = '" + SqlText(item) + "'  ";
             }
+            else condition += "and 1 = 0 ";
             string sql =
  @"update [mes_main].[dbo].[pack_pallets] set oba_spot_check = 'H'
   where 1 = 1 " + condition + "";
@@ -589,6 +590,7 @@ group by
             {
                 condition += "and pallet_nbr  = '" + SqlText(pallet) + "'  ";
             }
+            else condition += "and 1 = 0 ";
             string sql =
  @"update [mes_main].[dbo].[pack_pallets] set oba_spot_check = 'G'
   where 1 = 1 " + condition + "";
@@ -734,6 +736,7 @@ group by
             {
                 condition += "and containerno  = '" + SqlText(ContainerLot) + "'  ";
             }
+            else condition += "and 1 = 0 ";
             string sql =
  @"update [wh].[dbo].[tcontainer] set oba_status = 'G'
   where 1 = 1 " + condition + "";
@@ -756,6 +759,7 @@ group by
             {
                 condition += "and containerno  = '" + SqlText(Containerno) + "'  ";
             }
+            else condition += "and 1 = 0 ";
             string sql =
  @"update [wh].[dbo].[tcontainer] set oba_status = 'H'
   where 1 = 1 " + condition + "";
