@@ -892,8 +892,8 @@ a.el_grade
 
                 var strsql = $@"SELECT d.defect_type_desc,COUNT(a.serial_nbr) number
   FROM [mes_main].[dbo].[defects] a
-  left join mes_main.dbo.qc_visit b
-  on a.serial_nbr = b.serial_nbr and  b.visit_type = 'H'
+  left join (select distinct serial_nbr from mes_main.dbo.qc_visit where visit_type = 'H') b
+  on a.serial_nbr = b.serial_nbr
   left join mes_main.dbo.config_workstation c
   on a.wks_id=c.wks_id
   left join mes_main.dbo.config_defect_type d
