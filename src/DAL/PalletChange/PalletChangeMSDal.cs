@@ -38,7 +38,7 @@ namespace Warehouse.DAL.PalletChange
                 // the one with the highest id.
                 var query = from a in context.tcontainerpallets
                             from b in context.tstockinlogs.Where(s => s.palletno == a.palletno).DefaultIfEmpty()
-                            where a.palletno == Old && b.id == context.tstockinlogs.Where(c => c.palletno == Old).Max(d => d.id)
+                            where a.palletno == Old && (b == null || b.id == context.tstockinlogs.Where(c => c.palletno == Old).Max(d => d.id))
                             select new
                             {
                                 containerno = a.containerno,
