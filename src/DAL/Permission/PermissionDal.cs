@@ -359,22 +359,14 @@ namespace Warehouse.DAL.Permission
         /// <summary>
         /// 查询用户角色权限
         /// </summary>
-        /// <param name="userid"></param>
+        /// <param name="roleid"></param>
         /// <returns></returns>
-        public List<trolepermission> QueryRolePermission(int userid)
+        public List<trolepermission> QueryRolePermission(int roleid)
         {
             using (var wh = new whModel())
             {
-                var roleid = wh.tuserroles.Where(a => a.UserId == userid).ToList();
-                // A user with no roles gets an empty list, not null.
-                if (roleid.Count == 0)
-                {
-                    return new List<trolepermission>();
-                }
-                // Only the first user-role row returned is used. For a user with roles 3 and 7,
-                // the permissions of role 7 are never read.
-                var firstRoleId = roleid[0].RoleId;
-                var lst = wh.trolepermissions.Where(a => a.RoleId == firstRoleId).ToList();
+                // The caller passes the role being edited; its permissions are returned.
+                var lst = wh.trolepermissions.Where(a => a.RoleId == roleid).ToList();
                 return lst;
             }
         }
