@@ -27,12 +27,12 @@ namespace Warehouse.DAL.ProductionPlanCheck
         /// </summary>
         public string SearchDayMonthPlanSql(String DayWorkshop, String Dayyear, String Daymonth)
         {
-            // Row numbering runs over every row of a class before the workshop, year and month
-            // filters apply, so a row is returned only if it is the newest row of its class in the
-            // whole table.
+            // Row numbering runs within each class, workshop, year and month, so a row is returned
+            // only if it is the newest row of its class for the requested workshop, year and
+            // month.
             string dayMonthPlanSql =
             @"select s.*
-            from (select v.*,row_number() over(partition by v.class order by v.createtime desc) rw
+            from (select v.*,row_number() over(partition by v.class, v.workshop, v.year, v.month order by v.createtime desc) rw
             from [wh].[dbo].[ProductionPlan] v) s
             where s.rw = '1' and s.class = 'day' and s.year = '" + EscapeSqlValue(Dayyear) + "' and s.month = '" + EscapeSqlValue(Daymonth) + "' and s.workshop = '" + EscapeSqlValue(DayWorkshop) + "'";
             return dayMonthPlanSql;
@@ -55,7 +55,7 @@ namespace Warehouse.DAL.ProductionPlanCheck
             // Same ranking as the day query, filtered to the night class.
             string dayMonthPlanSql =
             @"select s.*
-            from (select v.*,row_number() over(partition by v.class order by v.createtime desc) rw
+            from (select v.*,row_number() over(partition by v.class, v.workshop, v.year, v.month order by v.createtime desc) rw
             from [wh].[dbo].[ProductionPlan] v) s
             where s.rw = '1' and s.class = 'night' and s.year = '" + EscapeSqlValue(Nightyear) + "' and s.month = '" + EscapeSqlValue(Nightmonth) + "' and s.workshop = '" + EscapeSqlValue(NightWorkshop) + "'";
             return dayMonthPlanSql;
