@@ -77,9 +77,9 @@ on a.serial_nbr=b.serial_nbr
 group by a.wks_id,a.wks_desc,a.shift_type,Convert(Char(10),a.wks_visit_date,120)
 ORDER BY a.wks_id,a.wks_desc,a.shift_type,Convert(Char(10),a.wks_visit_date,120)";
                 //--------------------行转列语句
-                string sql = declare + @"DECLARE @sql_str VARCHAR(8000)
-DECLARE @sql_col VARCHAR(8000)
-DECLARE @EE VARCHAR(8000)
+                string sql = declare + @"DECLARE @sql_str VARCHAR(MAX)
+DECLARE @sql_col VARCHAR(MAX)
+DECLARE @EE VARCHAR(MAX)
 SET @EE='';
 select @EE = @EE+'ISNULL(MAX(CASE wks_visit_date WHEN '''+ wks_visit_date+'''THEN Wks_Nbr END ),0) as ['+wks_visit_date+'过站数],'
  +'ISNULL(MAX(CASE wks_visit_date WHEN '''+ wks_visit_date+'''THEN Wks_Nbr-Wks_Bad_Nbr END ),0) as ['+wks_visit_date+'良品数],'
@@ -218,9 +218,9 @@ ORDER BY a.wks_id,a.wks_desc,a.shift_type,Convert(Char(10),a.wks_visit_date,120)
 
 --select * from #temmp
 
-DECLARE @sql_str VARCHAR(8000)
-DECLARE @sql_col VARCHAR(8000)
-DECLARE @EE VARCHAR(8000)
+DECLARE @sql_str VARCHAR(MAX)
+DECLARE @sql_col VARCHAR(MAX)
+DECLARE @EE VARCHAR(MAX)
 SET @EE='';
 select @EE = @EE+'ISNULL(MAX(CASE wks_visit_date WHEN '''+ wks_visit_date+'''THEN Wks_Nbr END ),0) as ['+wks_visit_date+'过站数],'
  +'ISNULL(MAX(CASE wks_visit_date WHEN '''+ wks_visit_date+'''THEN Wks_Nbr-Wks_Bad_Nbr END ),0) as ['+wks_visit_date+'良品数],'
