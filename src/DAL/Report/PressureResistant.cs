@@ -22,7 +22,7 @@ namespace Warehouse.DAL.Report
                 if (!string.IsNullOrEmpty(bt))
                 {
                     strWhere += "and [LastTime] >= '" + (bt ?? "").Replace("'", "''") + "'";
-                    strWhere += "and [LastTime] <= '" + (et ?? "").Replace("'", "''") + "'";
+                    strWhere += string.IsNullOrEmpty(et) ? "" : "and [LastTime] <= '" + et.Replace("'", "''") + "'";
                 }
                 strWhere += string.IsNullOrEmpty(lot) ? "" : " AND [BarCode] in (" + SqlInList(Convert.ToString(lot)) + ")";
                 string sql = @"SELECT [BarCode]
