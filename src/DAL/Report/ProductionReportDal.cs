@@ -47,9 +47,11 @@ namespace Warehouse.DAL.Report
                     s = s + " and f.sale_order = '" + EscapeSql(saleorder) + "'    ";
                 }
 
+                string s2 = s;
                 if (!string.IsNullOrEmpty(worktime))
                 {
                     s = s + " and a.shift_type = '" + EscapeSql(worktime) + "'    ";
+                    s2 = s2 + " and h.shift_type = '" + EscapeSql(worktime) + "'    ";
                 }
 
                 sql = @"select FA.process_code,FA.descriptions,FA.workshop,FA.station_nbr,FB.going_nbr from
@@ -105,7 +107,7 @@ LEFT JOIN
 					and g.process_idx-1 = d.process_idx
 					LEFT JOIN mes_main.DBO.wo_mfg f
 					ON f.workorder = e.workorder
-					where 1=1  "+s+@"
+					where 1=1  "+s2+@"
 					group by a.serial_nbr,b.area_code
 		 )zzsl
 		 group by  zzsl.ZZZD,zzsl.area_code      
