@@ -50,6 +50,7 @@ namespace Warehouse.DAL.ReturnStock
         public void MovePallet(string Pallet, int NewLocation)
         {
             using (var context = new whMSModel())
+            using (var tran = context.Database.BeginTransaction())
             {
                 var tstockinlogQuery = from a in context.tstockinlogs where a.palletno == Pallet && a.id == (from b in context.tstockinlogs where b.palletno == Pallet select b.id).Max() select a;             
                 int OldLocation = tstockinlogQuery.Select(a => a.storagelocationid).First();
@@ -115,6 +116,7 @@ namespace Warehouse.DAL.ReturnStock
                 context.tmovestocklogs.Add(ms);
 
                 context.SaveChanges();
+                tran.Commit();
             }
         }
 
