@@ -17,19 +17,19 @@ namespace Warehouse.DAL.TestDataDetail
             using (var db = new mesModel())
             {
                 string whereSql = "";
-                if (!string.IsNullOrEmpty( bt.ToString()))
+                if (!string.IsNullOrEmpty( bt))
                 {
-                    whereSql += "and iv.wks_visit_date >= '" + Convert.ToString(bt) + "'";
-                    whereSql += "and iv.wks_visit_date <= '" + Convert.ToString(et) + "'";               
+                    whereSql += "and iv.wks_visit_date >= '" + Convert.ToString(bt).Replace("'", "''") + "'";
+                    whereSql += string.IsNullOrEmpty(et) ? "" : "and iv.wks_visit_date <= '" + Convert.ToString(et).Replace("'", "''") + "'";               
                 }
 
-                whereSql += string.IsNullOrEmpty(workshop) ? "" : " and wm.area_code LIKE '" + Convert.ToString(workshop)+ "%'";
-                whereSql += string.IsNullOrEmpty(wo) ? "" : " AND wm.workorder = '" + Convert.ToString(wo) + "'";
-                whereSql += string.IsNullOrEmpty(lot) ? "" : " AND iv.serial_nbr = '" + Convert.ToString(lot) + "'";
-                whereSql += string.IsNullOrEmpty(pallet_nbr) ? "" : " AND bz.pallet_nbr = '" + Convert.ToString(pallet_nbr) + "'";
-                whereSql += string.IsNullOrEmpty(sale_order) ? "" : " AND wm.sale_order = '" + Convert.ToString(sale_order) + "'";
-                whereSql += string.IsNullOrEmpty(containerno) ? "" : " and pg.containerno =  '" + Convert.ToString(containerno) + "'";
-                whereSql += string.IsNullOrEmpty(check_nbr) ? "" : " and BZ.check_nbr =  '" + Convert.ToString(check_nbr) + "'";
+                whereSql += string.IsNullOrEmpty(workshop) ? "" : " and wm.area_code LIKE '" + Convert.ToString(workshop).Replace("'", "''")+ "%'";
+                whereSql += string.IsNullOrEmpty(wo) ? "" : " AND wm.workorder = '" + Convert.ToString(wo).Replace("'", "''") + "'";
+                whereSql += string.IsNullOrEmpty(lot) ? "" : " AND iv.serial_nbr = '" + Convert.ToString(lot).Replace("'", "''") + "'";
+                whereSql += string.IsNullOrEmpty(pallet_nbr) ? "" : " AND bz.pallet_nbr = '" + Convert.ToString(pallet_nbr).Replace("'", "''") + "'";
+                whereSql += string.IsNullOrEmpty(sale_order) ? "" : " AND wm.sale_order = '" + Convert.ToString(sale_order).Replace("'", "''") + "'";
+                whereSql += string.IsNullOrEmpty(containerno) ? "" : " and pg.containerno =  '" + Convert.ToString(containerno).Replace("'", "''") + "'";
+                whereSql += string.IsNullOrEmpty(check_nbr) ? "" : " and BZ.check_nbr =  '" + Convert.ToString(check_nbr).Replace("'", "''") + "'";
                 string sql = "select "+
                             " a.[product_code]/*组件类型*/\r\n"+
                             "\t   ,a.power_grade/*功率档位*/\r\n"+
@@ -173,19 +173,19 @@ namespace Warehouse.DAL.TestDataDetail
             using (var db = new mesModel())
             {
                 string whereSql = "";
-                if (!string.IsNullOrEmpty(bt.ToString()))
+                if (!string.IsNullOrEmpty(bt))
                 {
-                    whereSql += "and iv.wks_visit_date >= '" + Convert.ToString(bt) + "'";
-                    whereSql += "and iv.wks_visit_date <= '" + Convert.ToString(et) + "'";
+                    whereSql += "and iv.wks_visit_date >= '" + Convert.ToString(bt).Replace("'", "''") + "'";
+                    whereSql += string.IsNullOrEmpty(et) ? "" : "and iv.wks_visit_date <= '" + Convert.ToString(et).Replace("'", "''") + "'";
                 }
 
-                whereSql += string.IsNullOrEmpty(workshop) ? "" : " and wm.area_code LIKE '" + Convert.ToString(workshop) + "%'";
-                whereSql += string.IsNullOrEmpty(wo) ? "" : " AND wm.workorder = '" + Convert.ToString(wo) + "'";
+                whereSql += string.IsNullOrEmpty(workshop) ? "" : " and wm.area_code LIKE '" + Convert.ToString(workshop).Replace("'", "''") + "%'";
+                whereSql += string.IsNullOrEmpty(wo) ? "" : " AND wm.workorder = '" + Convert.ToString(wo).Replace("'", "''") + "'";
                 whereSql += string.IsNullOrEmpty(lot) ? "" : " AND ast.serial_nbr in (" + Convert.ToString(lot) + ")";
-                whereSql += string.IsNullOrEmpty(pallet_nbr) ? "" : " AND ppk.pallet_nbr = '" + Convert.ToString(pallet_nbr) + "'";
-                whereSql += string.IsNullOrEmpty(sale_order) ? "" : " AND wm.sale_order = '" + Convert.ToString(sale_order) + "'";
-                whereSql += string.IsNullOrEmpty(containerno) ? "" : " and pg.containerno =  '" + Convert.ToString(containerno) + "'";
-                whereSql += string.IsNullOrEmpty(check_nbr) ? "" : " and ppk.check_nbr =  '" + Convert.ToString(check_nbr) + "'";
+                whereSql += string.IsNullOrEmpty(pallet_nbr) ? "" : " AND ppk.pallet_nbr = '" + Convert.ToString(pallet_nbr).Replace("'", "''") + "'";
+                whereSql += string.IsNullOrEmpty(sale_order) ? "" : " AND wm.sale_order = '" + Convert.ToString(sale_order).Replace("'", "''") + "'";
+                whereSql += string.IsNullOrEmpty(containerno) ? "" : " and pg.containerno =  '" + Convert.ToString(containerno).Replace("'", "''") + "'";
+                whereSql += string.IsNullOrEmpty(check_nbr) ? "" : " and ppk.check_nbr =  '" + Convert.ToString(check_nbr).Replace("'", "''") + "'";
                 string sql = "SELECT \r\n"+
                        "        wh.containerno as container_nbr/*柜号*/\r\n"+
                        "        ,ast.[pallet_nbr]/*托盘编码*/\r\n"+
