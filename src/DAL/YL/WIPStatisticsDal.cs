@@ -17,23 +17,23 @@ namespace Warehouse.DAL.YL
                 string s = string.Empty;
                 if(!string.IsNullOrEmpty(StartDateTime))
                 {
-                    s = s + " and a.wks_visit_date >= '" + StartDateTime + "'  ";
+                    s = s + " and a.wks_visit_date >= '" + StartDateTime.Replace("'", "''") + "'  ";
                 }
                 if (!string.IsNullOrEmpty(EndDateTime))
                 {
-                    s = s + " and a.wks_visit_date <= '" + EndDateTime + "' ";
+                    s = s + " and a.wks_visit_date <= '" + EndDateTime.Replace("'", "''") + "' ";
                 }
                 if (!string.IsNullOrEmpty(WorkShop))
                 {
-                    s = s + "and b.area_code = '" + WorkShop + "'    ";
+                    s = s + "and b.area_code = '" + WorkShop.Replace("'", "''") + "'    ";
                 }
                 if (!string.IsNullOrEmpty(workorder))
                 {
-                    s = s + " and f.workorder =  '" + workorder + "'    ";
+                    s = s + " and f.workorder =  '" + workorder.Replace("'", "''") + "'    ";
                 }
                 if (!string.IsNullOrEmpty(saleorder))
                 {
-                    s = s + " and f.sale_order = '" + saleorder + "'    ";
+                    s = s + " and f.sale_order = '" + saleorder.Replace("'", "''") + "'    ";
                 }
 
                 sql = @"select FA.process_code,FA.descriptions,FA.workshop,FA.station_nbr,FB.going_nbr from
