@@ -11,11 +11,10 @@ namespace Warehouse.Models.mesModel
     {
 
         /// <summary>
-        /// Only ten characters here, against thirty in the other tables; a longer serial fails
-        /// validation on this table alone.
+        /// Thirty characters, as in the other tables.
         /// </summary>
         [Key]
-        [StringLength(10)]
+        [StringLength(30)]
         public string serial_nbr { get; set; }
 
         [Required]
