@@ -65,8 +65,8 @@ namespace WPFExcelReport
         
         private void Yarn_Inventory_Click(object sender, RoutedEventArgs e)
         {
-            // The button stays hidden while the export runs. It is shown again only if the export
-            // succeeds, so any failure leaves it hidden.
+            // The button stays hidden while the export runs. It is shown again when the export
+            // ends, whether it succeeds or fails.
             Yarn_Inventory.Visibility = System.Windows.Visibility.Hidden;
             InitDataBinding();
             DataSet dsSource = new DataSet();
@@ -86,7 +86,7 @@ namespace WPFExcelReport
                 }
 
                 // If the proxy gives back no table, nothing gets renamed, so this lookup throws.
-                // The catch below logs it, and the button stays hidden.
+                // The catch below logs it and shows the button again.
                 foreach (DataRow newrow in dsSource.Tables["YARN_INVENTORY"].Rows)
                 {
                     foreach (DataColumn column in dsSource.Tables["YARN_INVENTORY"].Columns)
@@ -116,7 +116,7 @@ namespace WPFExcelReport
                 wr.YARN_INVENTORY_TO_EXCEL("EXCEL");  
                 Yarn_Inventory.Visibility = System.Windows.Visibility.Visible;
             }
-            catch (Exception ex) { Tracer.Error(ex.StackTrace, ex); }
+            catch (Exception ex) { Tracer.Error(ex.StackTrace, ex); Yarn_Inventory.Visibility = System.Windows.Visibility.Visible; }
         }
 
         private void Fabric_Inventory_Click(object sender, RoutedEventArgs e)
@@ -240,7 +240,7 @@ namespace WPFExcelReport
                 END_INSPECTION_DATE.Text = "";
                 LOT.Text = null;
             }
-            catch (Exception ex) { Tracer.Error(ex.StackTrace, ex); }
+            catch (Exception ex) { Tracer.Error(ex.StackTrace, ex); Piece_Inspection.Visibility = System.Windows.Visibility.Visible; }
         }
 
     }
