@@ -167,7 +167,7 @@ namespace Warehouse.WebApi
         public IHttpActionResult SearchUserName(dynamic para)
         {
             int id = para.userId;
-            string username = new PermissionMSDal().GetUserInfo(id).Username;
+            string username = Common.DBType == 1 ? new PermissionDal().GetUserInfo(id).Username : new PermissionMSDal().GetUserInfo(id).Username;
             return Json(new { msg = "success", username = username });
 
         }
