@@ -32,6 +32,7 @@ namespace Warehouse.WebApi
 
         [Route("test")]
         [HttpPost]
+        [NonAction]
         public IHttpActionResult test()
         {
             using (var db = new whModel())
@@ -55,7 +56,7 @@ namespace Warehouse.WebApi
 
                     var resultJSON = listStaff.Select(a => new
                     {
-                        a.Password,
+                        Password = "",
                         a.workshop,
                         a.Username,
                         a.UserId,
@@ -92,7 +93,7 @@ namespace Warehouse.WebApi
 
                     var resultJSON = listStaff.Select(a => new
                     {
-                        a.Password,
+                        Password = "",
                         a.workshop,
                         a.Username,
                         a.UserId,
