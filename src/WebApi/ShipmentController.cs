@@ -130,7 +130,7 @@ namespace Warehouse.WebApi
                     return base.Json(new { result = "success", msg = "出库成功", data = new { stockinfo = stockList, goodsinfo = goodsInfoList } });
                 }
             }
-            return null;
+            return base.Json(new { result = "fail", msg = "出库失败" });
         }
     }
 }
