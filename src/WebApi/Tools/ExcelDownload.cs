@@ -92,7 +92,7 @@ namespace Warehouse.WebApi.Tools
                 Random r = new Random();
                 int RandomNumber = r.Next(100);
                 //转换成文件保存类型
-                string path = HttpContext.Current.Server.MapPath(string.Format("~/最终功率测试报表/{0}最终功率测试报表{1}.xls", CreateTimeString, RandomNumber));
+                string path = HttpContext.Current.Server.MapPath(string.Format("~/最终功率测试报表/{0}最终功率测试报表{1}_{2}.xls", CreateTimeString, RandomNumber, Guid.NewGuid().ToString("N")));
                 // The folder is created on first use; both branches then write the workbook the
                 // same way.
                 if (System.IO.Directory.Exists(HttpContext.Current.Server.MapPath("~/最终功率测试报表")))//判断一个文件夹是否存在  
