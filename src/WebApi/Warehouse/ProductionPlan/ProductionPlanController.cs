@@ -57,7 +57,7 @@ namespace Warehouse.WebApi.Warehouse.ProductionPlan
             string dayWorkShop = (string)dayInfo.workshop;
             string dayyear = (string)dayInfo.year;
             string dayMonth = (string)dayInfo.month;
-            dynamic nightInfo = para.dayInfo;
+            dynamic nightInfo = para.nightInfo ?? para.dayInfo;
             string nightWorkShop = (string)nightInfo.workshop;
             string nightyear = (string)nightInfo.year;
             string nightMonth = (string)nightInfo.month;
