@@ -33,6 +33,8 @@ namespace Warehouse.WebApi.Warehouse
                 //添加退库日志
                 List<treturnstocklog> itemList = new List<treturnstocklog>();
                 List<tstockoutlog> outLogList = new List<tstockoutlog>();
+                try
+                {
                 for (int i = 0; i <= pallets.Length - 1; i++)
                 {
                     //托盘号
@@ -76,9 +78,16 @@ namespace Warehouse.WebApi.Warehouse
                         return null;
                     }
                 }
-                //记录退库日志和出库日志
-                ReturnStockMSDalobj.ReturnStockLog(itemList);
-                ReturnStockMSDalobj.StockOutLog(outLogList);
+                }
+                finally
+                {
+                    //记录退库日志和出库日志
+                    if (itemList.Count > 0)
+                    {
+                        ReturnStockMSDalobj.ReturnStockLog(itemList);
+                        ReturnStockMSDalobj.StockOutLog(outLogList);
+                    }
+                }
                 return Json(new { type = "success", msg = "" });
             }
             catch (Exception e)
