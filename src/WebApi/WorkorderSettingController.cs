@@ -3,6 +3,7 @@ using System.Collections.Generic;
 using System.Web;
 using System.Web.Http;
 using System.Linq.Expressions;
+using System.Transactions;
 using Newtonsoft.Json;
 using Warehouse.DAL.WorkorderSetting;
 
@@ -21,17 +22,22 @@ namespace Warehouse.WebApi
             {
                 var dataInfo = para.dataInfo;
                 string workorder = para.workorder;
+                string originator = HttpContext.Current.Request.Cookies["userid"].Value;
                 DateTime createtime = System.DateTime.Now;
-                DT.DeleteWorkSet(workorder);
-                foreach (var item in dataInfo)
+                using (var scope = new TransactionScope())
                 {
-                    if (item.finalgrade == "其他")
+                    DT.DeleteWorkSet(workorder);
+                    foreach (var item in dataInfo)
                     {
-                        item.finalgrade = "";
+                        if (item.finalgrade == "其他")
+                        {
+                            item.finalgrade = "";
+                        }
+                        item.originator = originator;
+                        item.createtime = createtime;
+                        DT.InsertGradePower(item);
                     }
-                    item.originator = HttpContext.Current.Request.Cookies["userid"].Value;
-                    item.createtime = createtime;
-                    DT.InsertGradePower(item);
+                    scope.Complete();
                 }
                 return Json(new { StateCode = "success" });
             }
