@@ -20,7 +20,7 @@ namespace Warehouse.DAL.Packdalhistory
                   ,[machine_name]/*计算机名称*/
                   ,[wks_id]
               FROM [mes_main].[dbo].[pallets_deleted_hist]
-              where [pallet_nbr]='" + lot + "'";
+              where [pallet_nbr]='" + (lot ?? "").Replace("'", "''") + "'";
                 var result = db.DynamicListFromSql(sql, null).ToList();
                 return result;
             }

@@ -18,19 +18,19 @@ namespace Warehouse.DAL.WarehouseReport
 
                 if (!string.IsNullOrEmpty(containerno))
                 {
-                    s = s + "and LCLing.containerno = '" + containerno + "'    ";
+                    s = s + "and LCLing.containerno = '" + containerno.Replace("'", "''") + "'    ";
                 }
                 if (!string.IsNullOrEmpty(powergrade))
                 {
-                    s = s + "and LCLing.powergrade = '" + powergrade + "'    ";
+                    s = s + "and LCLing.powergrade = '" + powergrade.Replace("'", "''") + "'    ";
                 }
                 if (!string.IsNullOrEmpty(palletno))
                 {
-                    s = s + "and LCLingLotid.palletno = '" + palletno + "'   ";
+                    s = s + "and LCLingLotid.palletno = '" + palletno.Replace("'", "''") + "'   ";
                 }
                 if (!string.IsNullOrEmpty(state))
                 {
-                    s = s + " and LCLing.state = '" + state + "'    ";
+                    s = s + " and LCLing.state = '" + state.Replace("'", "''") + "'    ";
                 }
 
                 sql = @"SELECT LCLing.containerno,LCLing.state,LCLing.powergrade,LCLing.count,LCLingLotid.palletno
@@ -53,23 +53,23 @@ WHERE 1=1"+ s;
 
                 if (!string.IsNullOrEmpty(locationname))
                 {
-                    s = s + "and kw.locationname = '" + locationname + "'    ";
+                    s = s + "and kw.locationname = '" + locationname.Replace("'", "''") + "'    ";
                 }
                 if (!string.IsNullOrEmpty(name))
                 {
-                    s = s + "and ck.name = '" + name + "'    ";
+                    s = s + "and ck.name = '" + name.Replace("'", "''") + "'    ";
                 }
                 if (!string.IsNullOrEmpty(type))
                 {
-                    s = s + "and ck.type = '" + type + "'   ";
+                    s = s + "and ck.type = '" + type.Replace("'", "''") + "'   ";
                 }
                 if (!string.IsNullOrEmpty(pallet))
                 {
-                    s = s + " and lot.pallet = '" + pallet + "'    ";
+                    s = s + " and lot.pallet = '" + pallet.Replace("'", "''") + "'    ";
                 }
                 if (!string.IsNullOrEmpty(containerno))
                 {
-                    s = s + " and LCL.containerno = '" + containerno + "'    ";
+                    s = s + " and LCL.containerno = '" + containerno.Replace("'", "''") + "'    ";
                 }
                 sql = @"/****** Script for SelectTopNRows command from SSMS  ******/
 SELECT kw.locationname,ck.name,ck.type,lot.pallet,LCL.containerno,LCL.createuser,LCL.status
@@ -95,11 +95,11 @@ SELECT kw.locationname,ck.name,ck.type,lot.pallet,LCL.containerno,LCL.createuser
                 string s = string.Empty;
                 if (!string.IsNullOrEmpty(StartDateTime))
                 {
-                    s = s + " and a.pack_date >= '" + StartDateTime + "'  ";
+                    s = s + " and a.pack_date >= '" + StartDateTime.Replace("'", "''") + "'  ";
                 }
                 if (!string.IsNullOrEmpty(EndDateTime))
                 {
-                    s = s + " and a.pack_date <= '" + EndDateTime + "' ";
+                    s = s + " and a.pack_date <= '" + EndDateTime.Replace("'", "''") + "' ";
                 }
                 if (!string.IsNullOrEmpty(workorder))
                 {
@@ -107,11 +107,11 @@ SELECT kw.locationname,ck.name,ck.type,lot.pallet,LCL.containerno,LCL.createuser
                 }
                 if (!string.IsNullOrEmpty(product_code))
                 {
-                    s = s+"and a.product_code = '"+product_code+"'    ";
+                    s = s+"and a.product_code = '"+product_code.Replace("'", "''")+"'    ";
                 }
                 if (!string.IsNullOrEmpty(power_grade))
                 {
-                    s = s+"and a.power_grade = '"+power_grade+"'   ";
+                    s = s+"and a.power_grade = '"+power_grade.Replace("'", "''")+"'   ";
                 }
                 if (!string.IsNullOrEmpty(pallet_nbr))
                 {
@@ -119,11 +119,11 @@ SELECT kw.locationname,ck.name,ck.type,lot.pallet,LCL.containerno,LCL.createuser
                 }
                 if (!string.IsNullOrEmpty(final_grade))
                 {
-                    s = s+" and a.final_grade = '"+final_grade+"'    ";
+                    s = s+" and a.final_grade = '"+final_grade.Replace("'", "''")+"'    ";
                 }
                 if (!string.IsNullOrEmpty(current_grade))
                 {
-                    s = s+" and a.current_grade = '"+current_grade+"'    ";
+                    s = s+" and a.current_grade = '"+current_grade.Replace("'", "''")+"'    ";
                 }
 
                   sql = @"select a.pallet_nbr,a.pack_date,a.product_code,a.workorder,a.power_grade,a.final_grade,current_grade from mes_main.dbo.pack_pallets a
@@ -147,19 +147,19 @@ where c.containerno is null"+s;
                 string s = string.Empty;
                 if (!string.IsNullOrEmpty(StartDateTime))
                 {
-                    s = s + " and a.createtime >= '" + StartDateTime + "'  ";
+                    s = s + " and a.createtime >= '" + StartDateTime.Replace("'", "''") + "'  ";
                 }
                 if (!string.IsNullOrEmpty(EndDateTime))
                 {
-                    s = s + " and a.createtime <= '" + EndDateTime + "' ";
+                    s = s + " and a.createtime <= '" + EndDateTime.Replace("'", "''") + "' ";
                 }
                 if (!string.IsNullOrEmpty(oldstoragelocationid))
                 {
-                    s = s+"and b.locationname = '"+oldstoragelocationid+"'    ";
+                    s = s+"and b.locationname = '"+oldstoragelocationid.Replace("'", "''")+"'    ";
                 }
                 if (!string.IsNullOrEmpty(newstoragelocationid))
                 {
-                    s = s +"and c.locationname = '" + newstoragelocationid + "'   ";
+                    s = s +"and c.locationname = '" + newstoragelocationid.Replace("'", "''") + "'   ";
                 }
                 if (!string.IsNullOrEmpty(pallet))
                 {
@@ -188,11 +188,11 @@ where c.containerno is null"+s;
                 string s = string.Empty;
                 if (!string.IsNullOrEmpty(StartDateTime))
                 {
-                    s = s + " and a.createtime >= '" + StartDateTime + "'  ";
+                    s = s + " and a.createtime >= '" + StartDateTime.Replace("'", "''") + "'  ";
                 }
                 if (!string.IsNullOrEmpty(EndDateTime))
                 {
-                    s = s + " and a.createtime <= '" + EndDateTime + "' ";
+                    s = s + " and a.createtime <= '" + EndDateTime.Replace("'", "''") + "' ";
                 }
                 if (!string.IsNullOrEmpty(container))
                 {
@@ -218,11 +218,11 @@ where c.containerno is null"+s;
                 string s = string.Empty;
                 if (!string.IsNullOrEmpty(StartDateTime))
                 {
-                    s = s + " and a.createtime >= '" + StartDateTime + "'  ";
+                    s = s + " and a.createtime >= '" + StartDateTime.Replace("'", "''") + "'  ";
                 }
                 if (!string.IsNullOrEmpty(EndDateTime))
                 {
-                    s = s + " and a.createtime <= '" + EndDateTime + "' ";
+                    s = s + " and a.createtime <= '" + EndDateTime.Replace("'", "''") + "' ";
                 }
                 if (!string.IsNullOrEmpty(pallet))
                 {
