@@ -193,6 +193,7 @@ namespace Warehouse.Tests
         {
             var range = new { workshop = Area, workorder = Wo, saleorder = So, station = "M10", wks_id = Weld, wksid = Weld, behintime = D, endtime = E, bt = D, et = E, worktime = "", field = "" };
             Assert.Equal(new[] { "M10 5", "M15 3" }, Post("ProductionReport/StationNbrAndGoing", new { workshop = Area, workorder = Wo, saleorder = "", station = "", behintime = D, endtime = E, worktime = "" }).Select(r => Row(r, "process_code", "station_nbr")));
+            Assert.Equal(new[] { "M10 2" }, Post("ProductionReport/StationNbrAndGoing", new { workshop = Area, workorder = Wo, saleorder = "", station = "", behintime = D, endtime = E, worktime = "2" }).Select(r => Row(r, "process_code", "station_nbr")));
             Assert.Equal(Weld + " 5 1", Row(Post("ProductionReport/StationNbrAndGoingWKS", range).Single(), "wks_desc", "wke_nbr", "going_nbr"));
             Assert.Equal(new[] { "OK", "OK", "OK", "OK", "going" }, Col(Post("ProductionReport/StationDetailed", range).OrderBy(r => (string)r["serial_nbr"]), "ZT"));
             Assert.Equal(Sn, Col(Post("Produinc/Produinc", range), "serial_nbr").OrderBy(s => s));
@@ -220,6 +221,7 @@ namespace Warehouse.Tests
         public void W39_Pressure_resistance_lists_readings_in_range()
         {
             Assert.Equal(Sn[0] + " PASS", Row(Post("PressureResistant/QueryData", new { serialno = Sn[0] + " " + Sn[1], begintime = D, endtime = E }).Single(), "BarCode", "ReadResult"));
+            Assert.Single(Post("PressureResistant/QueryData", new { serialno = Sn[0], begintime = D, endtime = "" }));
         }
 
         [Fact]

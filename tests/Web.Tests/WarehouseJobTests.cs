@@ -290,7 +290,10 @@ namespace Warehouse.Tests
             Assert.Equal(1, Convert.ToInt32(Sql("select pallet_status from mes_main.dbo.pack_pallets where pallet_nbr = @p0", pallet)));
             Assert.Equal("N", (string)Sql("select status from wh.dbo.tlocationcondition where storagelocationid = @p0", location));
             Assert.Equal(1L, Sql("select count(*) from wh.dbo.tstockoutlog where palletno = @p0 and stockouttype = 2", pallet));
-            Assert.Contains("不是入库状态", (string)Post("ReturnStock/ReturnStockPallet", new { pallets = new[] { pallet } })["msg"]);
+            string next = Pallet();
+            StockIn(next, location);
+            Assert.Contains("不是入库状态", (string)Post("ReturnStock/ReturnStockPallet", new { pallets = new[] { next, pallet } })["msg"]);
+            Assert.Equal(1L, Sql("select count(*) from wh.dbo.tstockoutlog where palletno = @p0 and stockouttype = 2", next));
         }
 
         [Fact]
@@ -357,6 +360,7 @@ namespace Warehouse.Tests
             Assert.Contains("已经被扣留", (string)Post("OBAspotCheck/PallerDetain", new { palletLot = pallet, container = "" })["msg"]);
             Assert.Contains(Post("OBAspotCheck/HoldPallet")["data"], r => (string)r["palletNbr"] == pallet && (string)r["detainReason"] == "scratch");
             Assert.Equal("success", (string)Post("OBAspotCheck/ReleasePallet", new { palletLots = new[] { new { pallet, container } } })["status"]);
+            Post("OBAspotCheck/DetainPallet", new { palletLots = new[] { "" }, detainReason = "scratch" });
 
             Assert.Equal("G", (string)Sql("select oba_spot_check from mes_main.dbo.pack_pallets where pallet_nbr = @p0", pallet));
             Assert.Equal(1L, Sql("select count(*) from wh.dbo.oba_releasepallet where palletno = @p0", pallet));
@@ -462,14 +466,17 @@ namespace Warehouse.Tests
         [Fact]
         public void W22_the_monthly_production_plan_of_day_and_night_shifts_is_saved_and_read()
         {
-            string workshop = Key("W");
-            Func<string, int, string[]> plan = (shift, start) => new[] { workshop, "2026", "12", shift }.Concat(Enumerable.Range(start, 31).Select(n => n.ToString())).ToArray();
-            Post("ProductionPlan/DayProductionPlan", new { dayMonth = plan("day", 100) });
-            Post("ProductionPlan/NightProductionPlan", new { nightMonth = plan("night", 50) });
+            string workshop = Key("W"), other = Key("W");
+            Func<string, string, int, string[]> plan = (shop, shift, start) => new[] { shop, "2026", "12", shift }.Concat(Enumerable.Range(start, 31).Select(n => n.ToString())).ToArray();
+            Post("ProductionPlan/DayProductionPlan", new { dayMonth = plan(workshop, "day", 100) });
+            Post("ProductionPlan/NightProductionPlan", new { nightMonth = plan(workshop, "night", 50) });
+            Post("ProductionPlan/DayProductionPlan", new { dayMonth = plan(other, "day", 10) });
+            Post("ProductionPlan/NightProductionPlan", new { nightMonth = plan(other, "night", 70) });
 
             JToken found = Post("ProductionPlan/SearchMonthPlan", new { dayInfo = new { workshop, year = "2026", month = "12" } });
             Assert.Equal("130", (string)found["dayResult"].Single()["month31"]);
             Assert.Equal("50", (string)found["nightResult"].Single()["month1"]);
+            Assert.Equal("70", (string)Post("ProductionPlan/SearchMonthPlan", new { dayInfo = new { workshop, year = "2026", month = "12" }, nightInfo = new { workshop = other, year = "2026", month = "12" } })["nightResult"].Single()["month1"]);
             Assert.Equal("7", (string)Sql("select createuser from wh.dbo.ProductionPlan where workshop = @p0 and class = 'day'", workshop));
         }
 
@@ -562,6 +569,10 @@ namespace Warehouse.Tests
                 int userId = Convert.ToInt32(MySql("select UserId from tusers where Username = @p0", user));
                 Assert.Equal("Wang", (string)Post("Account/GetUserName", new { userid = userId })["data"]);
                 Post("Permission/DelUser", new { userids = new[] { userId } });
+                object role = MySql("insert into troles(RoleName) values (@p0); select last_insert_id()", Key("R"));
+                object permission = MySql("insert into tpermission(PermissionName) values (@p0); select last_insert_id()", Key("P"));
+                MySql("insert into trolepermissions values (@p0,@p1)", role, permission);
+                Assert.Equal(Convert.ToInt32(permission), (int)Post("Permission/QueryPermission", new { roleid = role })["roles"].Single()["permissionId"]);
                 Assert.Null(MySql("select UserId from tusers where Username = @p0", user));
             }
             finally
