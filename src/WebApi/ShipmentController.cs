@@ -74,7 +74,7 @@ namespace Warehouse.WebApi
             }
             else if (Code.Common.DBType == 1)
             {
-                List<object> stockList = LCLDalobj.QueryPalletStockInfoByConatiner(container);
+                List<object> stockList = LCLDalobj.QueryPalletStockInfoByContainer(container);
 
                 if (stockList == null)
                 {

@@ -58,7 +58,7 @@ left join wh.dbo.tstoragelocation c on c.id = b.storagelocationid
         /// <summary>
         /// 根据柜号查询托盘及库存信息; null when the container holds no pallet.
         /// </summary>
-        public List<dynamic> QueryStockInfoByContianer(string Container)
+        public List<dynamic> QueryStockInfoByContainer(string Container)
         {
             using (whMSModel context = new whMSModel())
             {

@@ -76,7 +76,7 @@ where a.id = (select max(id) from tstockinlog where palletno = '" + MySqlHelper.
         /// </summary>
         /// <param name="container"></param>
         /// <returns></returns>
-        public List<object> QueryPalletStockInfoByConatiner(string container)
+        public List<object> QueryPalletStockInfoByContainer(string container)
         {
             using (whModel context = new whModel())
             {

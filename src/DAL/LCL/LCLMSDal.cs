@@ -198,7 +198,7 @@ where a.ContainerNo='{0}' ORDER BY a.createtime desc", SqlText(Container));
 
             }
         }
-        public List<dynamic> QueryPalletStockInfoByConatiner(string container)
+        public List<dynamic> QueryPalletStockInfoByContainer(string container)
         {
             using (var db = new whMSModel())
             {

@@ -174,7 +174,7 @@ left join tlocationcondition c on c.storagelocationid = a.id and c.status='Y'";
             {
                 #region 
 
-                var r = new DelContainerMSDal().QueryStockInfoByContianer(Container);
+                var r = new DelContainerMSDal().QueryStockInfoByContainer(Container);
 
                 ///判断是否柜已入库
                 if (r != null)

@@ -30,7 +30,7 @@ namespace Warehouse.WebApi.Warehouse
             // A lottype other than "container" or "pallet" matches neither branch, so the response
             // is JSON null rather than an error.
             if (mach == "container")
-            { list = MSDalObj.QueryStockInfoByContianer(lot);  }
+            { list = MSDalObj.QueryStockInfoByContainer(lot);  }
             if (mach == "pallet")
             { list = MSDalObj.QueryStockInfoByPallet(lot); }
             return Json(list);

@@ -19,7 +19,7 @@ namespace Warehouse.WebApi.Warehouse
     public class ReturnStockController : ApiController
     {
         private ReturnStockMSDal ReturnStockMSDalobj = new ReturnStockMSDal();
-        private LCLMSDal LCLMSDalibj = new LCLMSDal();
+        private LCLMSDal LCLMSDalObj = new LCLMSDal();
         private StockInMSDal StockInMSDalobj = new StockInMSDal();
 
         [Route("api/ReturnStock/ReturnStockPallet")]
@@ -41,7 +41,7 @@ namespace Warehouse.WebApi.Warehouse
                     palletno = pallets[i];
                     //获取托盘入库状态
                     if (Code.Common.DBType == 0) { 
-                    List<dynamic> palletQuery = LCLMSDalibj.QueryStockInfoByPallet(palletno);
+                    List<dynamic> palletQuery = LCLMSDalObj.QueryStockInfoByPallet(palletno);
                     if (palletQuery.FirstOrDefault().status != 2)
                     {
                         return Json(new { type = "fail", msg = "托盘" + palletno + "不是入库状态不能退库，目前状态码为" + palletQuery.FirstOrDefault().status.ToString() });
