@@ -70,7 +70,7 @@ namespace SqlServer
                 {
                     Host = host, Port = server.Length > 1 ? int.Parse(server[1]) : 5432, Database = "mssql",
                     Username = get("user id") ?? get("uid") ?? get("user"), Password = get("password") ?? get("pwd"),
-                    SearchPath = catalog == "" ? "public" : catalog + ",public", Enlist = false,
+                    SearchPath = catalog == "" ? "public" : catalog + ",public", Enlist = true,
                 }.ConnectionString;
             }
         }

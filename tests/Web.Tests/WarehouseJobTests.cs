@@ -503,6 +503,7 @@ namespace Warehouse.Tests
             Assert.Equal(327.5m, (decimal)Post("WorkorderSetting/QueryPowerGroup", new { powerGroup = group.ToString() })["powerInfo"][0]["lower_power"]);
             Post("WorkorderSetting/InsertGradePower", new { workorder, dataInfo = new[] { new { workorder, finalgrade = "A", powergrade = group.ToString() }, new { workorder, finalgrade = "其他", powergrade = group.ToString() } } });
             Post("WorkorderSetting/InsertGradePower", new { workorder, dataInfo = new[] { new { workorder, finalgrade = "B", powergrade = group.ToString() } } });
+            Assert.Equal("fail", (string)Post("WorkorderSetting/InsertGradePower", new { workorder, dataInfo = new[] { new { workorder, finalgrade = "C", powergrade = group.ToString() }, new { workorder, finalgrade = "D", powergrade = "x" } } })["StateCode"]);
 
             JToken bound = Post("WorkorderSetting/WorkSetInfo", new { workorder })["currentInfo"];
             Assert.Equal("B", (string)bound.Single()["finalgrade"]);
