@@ -209,7 +209,7 @@ Public Class FrmAusgang
             ' decimal point. Apostrophes in the remark are doubled for the SQL literal. When a
             ' match is found, Exit Sub stops the loop, but rows inserted in earlier iterations
             ' stay saved.
-            If RowExists("Ausgang", "ArtikelID = " + artikelID + " and KundenID = " + kundenID + " and projektID = " + projektID + " and AusgangDatum = #" + datum + "# and  Anzahl = " + Val(anzahl).ToString(Globalization.CultureInfo.InvariantCulture) + " and einzelverkaufpreis = " + Val(vkpries).ToString(Globalization.CultureInfo.InvariantCulture) + " and ausgangBemerkung = '" + Replace(bem, "'", "''") + "'") = True Then
+            If RowExists("Ausgang", "ArtikelID = " + artikelID + " and KundenID = " + kundenID + " and projektID = " + projektID + " and AusgangDatum = #" + dtDatum.Value.ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture) + "# and  Anzahl = " + Val(anzahl).ToString(Globalization.CultureInfo.InvariantCulture) + " and einzelverkaufpreis = " + Val(vkpries).ToString(Globalization.CultureInfo.InvariantCulture) + " and ausgangBemerkung = '" + Replace(bem, "'", "''") + "'") = True Then
                 Call PopulateArtikelTable()
 
                 eingangRows = globalDataset.Tables("TblArtikel").Select("ArtikelID = " + artikelID)

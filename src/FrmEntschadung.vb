@@ -135,6 +135,7 @@ Public Class FrmEntschadung
         'Jetzt die aktuelle reihe von dgArtikel in warenkorb Tbale
         'selektieren
         dgEntschadigt.Rows(newrow).Cells("Restliche").Value = Val(dgArtikel.CurrentRow.Cells("Verfügbar").Value.ToString) - (alreadyIssuedFromCurrentEingangID(dgArtikel.CurrentRow.Cells("EingangID").Value.ToString) + Val(txtAnzahl.Text))
+        dgEntschadigt.Rows(newrow).Tag = dgArtikel.CurrentRow.Cells("Verfügbar").Value.ToString
         For i = 0 To dgArtikel.Columns.Count - 1
             thevalue = dgArtikel.CurrentRow.Cells(i).Value.ToString
             dgEntschadigt.Rows(newrow).Cells(i).Value = thevalue
@@ -192,13 +193,13 @@ Public Class FrmEntschadung
         ' Each pending row becomes one insert into Entschadung plus an update of the receipt's
         ' restliche.
         For i = 0 To dgEntschadigt.Rows.Count - 1
-            artikelID = artikelID ' aus cboArtikel
+            artikelID = dgEntschadigt.Rows(i).Cells("ArtikelID").Value ' aus dgEntschadigt
             eingangID = dgEntschadigt.Rows(i).Cells("eingangID").Value
             entschadungDatum = entschadungDatum  ' aus dticker
             anzahl = dgEntschadigt.Rows(i).Cells("Anzahl").Value
             bemerkung = bemerkung ' txtbemerkung
             'Prüfen ob eintrag existiert
-            If RowExists("Entschadung", "ArtikelID = " & artikelID & " and EingangID = " & eingangID & " and EntschadungDatum = #" & entschadungDatum & "# and  Anzahl = " & CInt(Val(anzahl)) & " and EntschadungBemerkung = '" & Replace(bemerkung, "'", "''") & "'") Then
+            If RowExists("Entschadung", "ArtikelID = " & artikelID & " and EingangID = " & eingangID & " and EntschadungDatum = #" & dtDatum.Value.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) & "# and  Anzahl = " & CInt(Val(anzahl)) & " and EntschadungBemerkung = '" & Replace(bemerkung, "'", "''") & "'") Then
                 'JA
                 Dim Rowarray As DataRow()
 
@@ -210,9 +211,18 @@ Public Class FrmEntschadung
                 Dim theNachricht As String = "Ein Eintrag mit diesen daten :- " & vbNewLine & "Artikel: " & cboArtikel.Text & vbNewLine & _
                 "Datum: " & entschadungDatum & vbNewLine & "Anzahl: " & anzahl & _
                 vbNewLine & " bereit existiert." & vbNewLine & "Möchten Sie trotzdem fortfahren ?"
-                ' Any answer but Yes stops the loop; inserts and updates from earlier rows of this
-                ' loop are already executed.
+                ' Any answer but Yes stops the loop; the earlier rows of this loop, already written,
+                ' leave the pending grid, and the later rows of their receipts keep what is left.
                 If MsgBox(theNachricht, MsgBoxStyle.YesNoCancel) <> MsgBoxResult.Yes Then
+                    Dim geschrieben, rest As Integer
+                    For geschrieben = i - 1 To 0 Step -1
+                        For rest = geschrieben + 1 To dgEntschadigt.Rows.Count - 1
+                            If dgEntschadigt.Rows(rest).Cells("EingangID").Value = dgEntschadigt.Rows(geschrieben).Cells("EingangID").Value Then
+                                dgEntschadigt.Rows(rest).Tag = Val(dgEntschadigt.Rows(rest).Tag) - Val(dgEntschadigt.Rows(geschrieben).Cells("Anzahl").Value)
+                            End If
+                        Next
+                        dgEntschadigt.Rows.RemoveAt(geschrieben)
+                    Next
                     Exit Sub
                 End If
             End If 'ende der eintrag existierung prüfung
@@ -266,6 +276,7 @@ Public Class FrmEntschadung
             If eingangID = eingangIDtoCheck Then
                 thebreitstellung = Val(dgEntschadigt.Rows(i).Cells("Anzahl").Value)
                 newRestliche += thebreitstellung
+                aktuelleRestlicheAnzahl = Val(dgEntschadigt.Rows(i).Tag)
                 remainingCountBasedOnAlreadyIssued = (aktuelleRestlicheAnzahl) - (newRestliche)
             End If
         Next

@@ -150,7 +150,7 @@ Public Class FrmEingang
 
         If (eingangIDToEdit = "") Then
             ' Search the existing eingang whether its the same
-            If RowExists("Eingang", "ArtikelID = " & c & " and HerstellerID = " & h & " and LieferantID = " & k & " and LieferungDatum = #" & tDatum & "# and  Anzahl = " & b & " and einzelpreis = " & g) = True Then
+            If RowExists("Eingang", "ArtikelID = " & c & " and HerstellerID = " & h & " and LieferantID = " & k & " and LieferungDatum = #" & dtDatum.Value.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture) & "# and  Anzahl = " & b & " and einzelpreis = " & g) = True Then
                 ' force user whether he wants to make this change
                 If (MsgBox("ACHTUNG: Doppelbuchung ! " & vbNewLine & "Ein Eintrag für den gleich Artikel & Hersteller & Lieferant & Datum & Anzahl & Einzelpreis existiert bereits in den Datenbank.Möchten Sie es wieder eintragen ?", MsgBoxStyle.YesNoCancel) <> MsgBoxResult.Yes) Then
                     Exit Sub

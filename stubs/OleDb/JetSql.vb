@@ -1,6 +1,7 @@
 ' Part of the stand-in for the Jet OLE DB provider (see OleDb.vb): turns the Access SQL that the
 ' program sends into SQLite's dialect. Dates are stored as 'yyyy-MM-dd HH:mm:ss' so that they
-' compare and sort; #dd/MM/yyyy# literals and 'dd/MM/yyyy' strings and parameters become that form.
+' compare and sort; 'dd/MM/yyyy' strings and parameters become that form, and so do #date# literals,
+' read as Jet reads them: #yyyy-MM-dd#, or #MM/dd/yyyy# and day first only where that is no date.
 ' True/False become 1/0, Select @@Identity the last inserted key, and "?" and "@name" placeholders
 ' are numbered in order for binding by position. A qualified name "Table.Column" whose table is not
 ' in the statement names a column of a saved query and becomes "Column". A result column given by
@@ -33,6 +34,7 @@ Namespace System.Data.OleDb
         End Class
 
         Private ReadOnly JetDate As New Text.RegularExpressions.Regex("^\s*(\d{1,2})/(\d{1,2})/(\d{4})\s*$")
+        Private ReadOnly IsoDate As New Text.RegularExpressions.Regex("^\s*(\d{4})-(\d{1,2})-(\d{1,2})\s*$")
         Private ReadOnly ClauseWords As New Collections.Generic.HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {
             "where", "order", "group", "having", "inner", "left", "right", "outer", "join", "on", "set", "values", "union", "as"}
 
@@ -55,7 +57,7 @@ Namespace System.Data.OleDb
                     Case TokenKind.DateLiteral
                         Dim inner As String = t.Text.Substring(1, t.Text.Length - 2)
                         t.Kind = TokenKind.Text
-                        t.Text = "'" & If(ToStoredDate(inner), inner.Replace("'", "''")) & "'"
+                        t.Text = "'" & If(LiteralToStoredDate(inner), inner.Replace("'", "''")) & "'"
                     Case TokenKind.SystemVariable
                         If String.Equals(t.Text, "@@Identity", StringComparison.OrdinalIgnoreCase) Then
                             t.Kind = TokenKind.Symbol
@@ -114,6 +116,15 @@ Namespace System.Data.OleDb
             Dim year As Integer = Integer.Parse(m.Groups(3).Value, Globalization.CultureInfo.InvariantCulture)
             If month < 1 OrElse month > 12 OrElse day < 1 OrElse day > DateTime.DaysInMonth(year, month) Then Return Nothing
             Return New DateTime(year, month, day).ToString("yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
+        End Function
+
+        ' The text of a #date# literal in the stored form; Nothing where it is no date.
+        Private Function LiteralToStoredDate(ByVal text As String) As String
+            Dim iso As Text.RegularExpressions.Match = IsoDate.Match(text)
+            If iso.Success Then Return ToStoredDate(iso.Groups(3).Value & "/" & iso.Groups(2).Value & "/" & iso.Groups(1).Value)
+            Dim m As Text.RegularExpressions.Match = JetDate.Match(text)
+            If Not m.Success Then Return Nothing
+            Return If(ToStoredDate(m.Groups(2).Value & "/" & m.Groups(1).Value & "/" & m.Groups(3).Value), ToStoredDate(text))
         End Function
 
         Private Function Split(ByVal sql As String) As Collections.Generic.List(Of Token)
