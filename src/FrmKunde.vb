@@ -162,6 +162,7 @@ Public Class FrmKunde
 
     Private Sub dgKunde_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgKunde.CellClick
         ' Clicking a cell selects its whole row, which Edit and Delete require.
+        If dgKunde.CurrentRow Is Nothing Then Exit Sub
         dgKunde.CurrentRow.Selected = True
     End Sub
 
