@@ -31,6 +31,10 @@ Public Class FrmLagerOrt
         ' cmdZurück being visible is the edit-mode flag: cmdEdit_Click shows it, fullSizeForm
         ' hides it. The update then targets the LagerOrtID captured when editing began.
         If cmdZurück.Visible Then
+            If RowExists("LagerOrt", "LagerOrtName = '" & Replace(ortName, "'", "''") & "' AND LagerOrtID <> " & LagerOrtID) Then
+                MsgBox("Die LagerOrt " & ortName & " existiert bereit")
+                Exit Sub
+            End If
             sqlStr = "Update lagerort set lagerOrtName = '" & Replace(ortName, "'", "''") & "' , lagerortBemerkung = " & _
             "'" & Replace(LagerOrtBemerkung, "'", "''") & "' where lagerortID = " & LagerOrtID
 
