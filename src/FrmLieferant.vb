@@ -40,9 +40,12 @@ Public Class FrmLieferant
                 If MsgBox("Die Lieferantnummer " & lNr & " existiert bereit." & vbCrLf & "Möchten Sie dieser eintrag ersetzen ?", MsgBoxStyle.YesNoCancel) <> MsgBoxResult.Yes Then
                     Exit Sub
                 End If
+                sqlStr = "update Lieferant " & _
+                         "set LieferantName = '" & Replace(lName, "'", "''") & "' , lieferantaddress = '" & Replace(lAddress, "'", "''") & "' , lieferantBemerkung = '" & Replace(lBemerkung, "'", "''") & "' where LieferantNr = '" & Replace(lNr, "'", "''") & "'"
+            Else
+                'inserting
+                sqlStr = "Insert into Lieferant(LieferantNr, LieferantName, lieferantaddress, lieferantBemerkung) values ('" & Replace(lNr, "'", "''") & "','" & Replace(lName, "'", "''") & "','" & Replace(lAddress, "'", "''") & "','" & Replace(lBemerkung, "'", "''") & "')"
             End If
-            'inserting
-            sqlStr = "Insert into Lieferant(LieferantNr, LieferantName, lieferantaddress, lieferantBemerkung) values ('" & Replace(lNr, "'", "''") & "','" & Replace(lName, "'", "''") & "','" & Replace(lAddress, "'", "''") & "','" & Replace(lBemerkung, "'", "''") & "')"
         Else
             sqlStr = "update Lieferant " & _
                      "set LieferantNr = '" & Replace(lNr, "'", "''") & "' , LieferantName = '" & Replace(lName, "'", "''") & "' , lieferantaddress = '" & Replace(lAddress, "'", "''") & "' , lieferantBemerkung = '" & Replace(lBemerkung, "'", "''") & "' where lieferantID = " & lieferantIDtoEdit
@@ -68,6 +71,9 @@ Public Class FrmLieferant
     Private Sub dgLieferant_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLieferant.CellClick
         ' Marks the clicked row as selected, which the Selected checks and SelectedRows(0) in edit
         ' and delete rely on.
+        If dgLieferant.CurrentRow Is Nothing Then
+            Exit Sub
+        End If
         dgLieferant.CurrentRow.Selected = True
     End Sub
 
@@ -76,6 +82,9 @@ Public Class FrmLieferant
     End Sub
 
     Private Sub dgLieferant_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLieferant.CellDoubleClick
+        If dgLieferant.CurrentRow Is Nothing Then
+            Exit Sub
+        End If
         dgLieferant.CurrentRow.Selected = True
         ' The dialog gets the row values and this form as caller, then opens modally.
         FrmLieferantUpdate.lieferantID = dgLieferant.SelectedRows(0).Cells("LieferantID").Value.ToString
