@@ -152,7 +152,7 @@ Public Class FrmProject
 
     Private Sub dgProjekt_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgProjekt.CellClick
         ' Selecting the clicked row lets the CurrentRow.Selected checks in Edit and Delete pass.
-        dgProjekt.CurrentRow.Selected = True
+        If dgProjekt.CurrentRow IsNot Nothing Then dgProjekt.CurrentRow.Selected = True
     End Sub
 End Class
 End Namespace
