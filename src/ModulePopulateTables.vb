@@ -125,11 +125,11 @@ Module ModulePopulateTables
         "Anzahl, EinzelPreis, Restliche as Verfügbar from EingangDescriptive " & condition
 
         'Clear out the table and fill it
-        If globalDataset.Tables("TblEingangDescriptiveForLagerOrtStand") IsNot Nothing Then
-            globalDataset.Tables("TblEingangDescriptiveForLagerOrtStand").Clear()
+        If globalDataset.Tables(tableName) IsNot Nothing Then
+            globalDataset.Tables(tableName).Clear()
         End If
         globalDataAdapter.SelectCommand.CommandText = sqlStr
-        globalDataAdapter.Fill(globalDataset, "TblEingangDescriptiveForLagerOrtStand")
+        globalDataAdapter.Fill(globalDataset, tableName)
 
 
     End Sub
