@@ -47,11 +47,11 @@ Module PublicModule
     Private Declare Function SQLConfigDataSource Lib "ODBCCP32.DLL" (ByVal hwndParent As Long, ByVal fRequest As Long, _
                          <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszDriver As String, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszAttributes As String) As Long
     Private Declare Function RegCloseKey Lib "advapi32" (ByVal hKey As Long) As Long 'close registry section
-    Private Declare Function RegOpenKeyEx Lib "advapi32" Alias "RegOpenKeyExA" (ByVal hKey As Long, ByVal lpSubKey As String, _
-                         ByVal ulOptions As Long, ByVal samDesired As Long, ByRef phkResult As Long) As Long
-    Private Declare Function RegQueryValueEx Lib "advapi32" Alias "RegQueryValueExA" (ByVal hKey As Long, _
-                         ByVal lpValueName As String, ByVal lpReserved As Long, _
-                         ByRef lpType As Long, ByVal lpData As String, ByRef lpcbData As Long) As Long
+    Private Declare Function RegOpenKeyEx Lib "advapi32" Alias "RegOpenKeyExA" (ByVal hKey As Integer, ByVal lpSubKey As String, _
+                         ByVal ulOptions As Integer, ByVal samDesired As Integer, ByRef phkResult As Integer) As Integer
+    Private Declare Function RegQueryValueEx Lib "advapi32" Alias "RegQueryValueExA" (ByVal hKey As Integer, _
+                         ByVal lpValueName As String, ByVal lpReserved As Integer, _
+                         ByRef lpType As Integer, ByVal lpData As String, ByRef lpcbData As Integer) As Integer
     Private Const vbAPINull As Int32 = 0        ' NULL Pointer
     Private Const REG_SZ As Integer = 1         ' Unicode nul terminated string
     Private Const KEY_ALL_ACCESS As Int32 = 131135
@@ -210,7 +210,7 @@ Module PublicModule
         Dim sDriver As String = "Microsoft Access Driver (*.mdb)"   ' Driver text name
         Dim sNewDSNName As String = "DSNTest1"                      ' New DSN name
         Dim sDescription As String
-        Dim sLocation As String = "C:\Installshield Projects\Warehouse\Warehouse Project\Warehouse\Warehouse\DB"
+        Dim sLocation As String = "C:\Installshield Projects\Warehouse\Warehouse Project\Warehouse\Warehouse\DB\Warehouse.mdb"
 
         MakeDSN(sNewDSNName, sDriver, sLocation, ODBC_ADD_DSN)
 
@@ -276,7 +276,7 @@ Module PublicModule
             sAttributes = "DSN=" & sDSN & vbNullChar & "DBQ=" & sDBFile & vbNullChar
 
             ' Now call the ODBC setup proc to add/remove/configure the db.
-            sRet = SQLConfigDataSource(0, lAction, sDriver, sAttributes)
+            sRet = SQLConfigDataSource(0, CInt(lAction), sDriver, sAttributes)
         End If
     End Sub
 
