@@ -27,8 +27,10 @@ Public Class frmArtikel
                 If MsgBox("Die Artikelnummer " & artikelNr & " existiert bereit" & vbNewLine & "Möchten Sie es ersetzen ?", MsgBoxStyle.YesNoCancel) <> vbYes Then
                     Exit Sub
                 End If
+                sqlStr = "update Artikel set ArtikelName = '" & Replace(artikelName, "'", "''") & "' , ArtikelBeschreibung = '" & Replace(artikelBeschreibung, "'", "''") & "' where ArtikelNr = '" & Replace(artikelNr, "'", "''") & "'"
+            Else
+                sqlStr = "Insert into Artikel(ArtikelNr, ArtikelName, ArtikelBeschreibung) values ('" & Replace(artikelNr, "'", "''") & "','" & Replace(artikelName, "'", "''") & "','" & Replace(artikelBeschreibung, "'", "''") & "')"
             End If
-            sqlStr = "Insert into Artikel(ArtikelNr, ArtikelName, ArtikelBeschreibung) values ('" & Replace(artikelNr, "'", "''") & "','" & Replace(artikelName, "'", "''") & "','" & Replace(artikelBeschreibung, "'", "''") & "')"
         Else
             'Update artikel
             sqlStr = "update Artikel set ArtikelNr = '" & Replace(artikelNr, "'", "''") & "' , ArtikelName = '" & Replace(artikelName, "'", "''") & "' , ArtikelBeschreibung = '" & Replace(artikelBeschreibung, "'", "''") & "' where ArtikelID = " & artikelIDToEdit
