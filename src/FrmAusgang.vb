@@ -193,10 +193,10 @@ Public Class FrmAusgang
         End If
 
         Dim restliche As Integer
-        ' Every basket row is saved under the article, customer and project currently chosen in
-        ' the combos. Only EingangID, Anzahl and EinzelPreis come from the row.
+        ' Every basket row is saved under the customer and project currently chosen in the combos.
+        ' ArtikelID, EingangID, Anzahl and EinzelPreis come from the row.
         For i = 0 To Me.dgWarenKorb.Rows.Count - 1
-            artikelID = artikelID
+            artikelID = Me.dgWarenKorb.Rows(i).Cells("ArtikelID").Value
             kundenID = kundenID
             projektID = projektID
             eingangID = Me.dgWarenKorb.Rows(i).Cells("eingangID").Value
@@ -365,6 +365,7 @@ Public Class FrmAusgang
         ' Example: Verfügbar 10, 3 already in the basket from this lot, and 4 entered gives
         ' Restliche 3.
         dgWarenKorb.Rows(rowindex).Cells("Restliche").Value = Val(dgAusgang.CurrentRow.Cells("Verfügbar").Value.ToString) - (alreadyIssuedFromCurrentEingangID(dgAusgang.CurrentRow.Cells("EingangID").Value.ToString) + Val(Me.txtAnzahl.Text))
+        dgWarenKorb.Rows(rowindex).Tag = dgAusgang.CurrentRow.Cells("Verfügbar").Value.ToString
         For i = 0 To dgAusgang.Columns.Count - 1
             gotData = Me.dgAusgang.CurrentRow.Cells(i).Value.ToString
             ' The Verfügbar value first lands in the "Anzahl" column, which sits at the same
@@ -478,7 +479,7 @@ Public Class FrmAusgang
     End Sub
 
     ''' <summary>
-    ''' Returns 0 when no basket row has this EingangID. Verfügbar stays 0 when no lot row matches.
+    ''' Returns 0 when no basket row has this EingangID. Verfügbar is the lot's when its row was added.
     ''' </summary>
     Private Function remainingCountBasedOnAlreadyIssued(ByVal eingangID As String) As Integer
         Dim eingangID1 As String
@@ -507,6 +508,7 @@ Public Class FrmAusgang
                 ' stored in the Integer.
                 anzahl = Val(Me.dgWarenKorb.Rows(i).Cells("Anzahl").Value)
                 rggrgrt = rggrgrt + anzahl
+                verfügbar = Val(Me.dgWarenKorb.Rows(i).Tag)
 
                 remainingCountBasedOnAlreadyIssued = verfügbar - rggrgrt
             End If

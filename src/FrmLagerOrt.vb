@@ -152,6 +152,7 @@ Public Class FrmLagerOrt
     ''' Delete rely on.
     ''' </summary>
     Private Sub dgLagerOrt_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLagerOrt.CellClick
+        If Me.dgLagerOrt.CurrentRow Is Nothing Then Exit Sub
         Me.dgLagerOrt.CurrentRow.Selected = True
     End Sub
 

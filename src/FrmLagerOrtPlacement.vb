@@ -40,6 +40,7 @@ Public Class FrmLagerOrtPlacement
         Next number
     End Sub
     Private Sub dgLagerortPlacement_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgLagerortPlacement.CellClick
+        If dgLagerortPlacement.CurrentRow Is Nothing Then Exit Sub
         dgLagerortPlacement.CurrentRow.Selected = True
     End Sub
     Private Sub cmdAddLagerort_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddLagerort.Click

@@ -41,14 +41,23 @@ Public Class FrmProject
     Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
         Dim projektName As String = Trim(txtProjektname.Text)
         Dim projektBemerkung As String = Trim(txtProjektBemerkung.Text)
-        ' In edit mode the loaded row is updated; otherwise the name is checked and a new row is
-        ' inserted.
+        ' The name is checked against the other projects; then in edit mode the loaded row is
+        ' updated, otherwise a new row is inserted.
         If cmdZurück.Visible = True Then
             sqlStr = "Update projekt set projektName = @projektName , projektBemerkung = @projektBemerkung where projektID = @projektID"
             ' globalCommand is shared, so a connection is only set when none is there and an
             ' existing one is kept.
             If globalCommand.Connection Is Nothing Then
                 globalCommand.Connection = globalConnection
+            End If
+            globalCommand.CommandText = "SELECT COUNT(*) FROM Projekt WHERE projektName = @projektName AND projektID <> @projektID"
+            globalCommand.Parameters.Clear()
+            AddParameter("@projektName", projektName)
+            AddParameter("@projektID", projektID)
+            If Convert.ToInt32(globalCommand.ExecuteScalar()) > 0 Then
+                globalCommand.Parameters.Clear()
+                MsgBox("Die LagerOrt " & projektName & " existiert bereit")
+                Exit Sub
             End If
             globalCommand.CommandText = sqlStr
             globalCommand.Parameters.Clear()

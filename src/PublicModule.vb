@@ -46,7 +46,7 @@ Module PublicModule
 
     Private Declare Function SQLConfigDataSource Lib "ODBCCP32.DLL" (ByVal hwndParent As Long, ByVal fRequest As Long, _
                          <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszDriver As String, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszAttributes As String) As Long
-    Private Declare Function RegCloseKey Lib "advapi32" (ByVal hKey As Long) As Long 'close registry section
+    Private Declare Function RegCloseKey Lib "advapi32" (ByVal hKey As Integer) As Integer 'close registry section
     Private Declare Function RegOpenKeyEx Lib "advapi32" Alias "RegOpenKeyExA" (ByVal hKey As Integer, ByVal lpSubKey As String, _
                          ByVal ulOptions As Integer, ByVal samDesired As Integer, ByRef phkResult As Integer) As Integer
     Private Declare Function RegQueryValueEx Lib "advapi32" Alias "RegQueryValueExA" (ByVal hKey As Integer, _

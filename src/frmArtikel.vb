@@ -77,6 +77,7 @@ Public Class frmArtikel
         clearControls()
     End Sub
     Private Sub dgArtikel_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgArtikel.CellClick
+        If dgArtikel.CurrentRow Is Nothing Then Exit Sub
         dgArtikel.CurrentRow.Selected = True
     End Sub
 
@@ -84,6 +85,7 @@ Public Class frmArtikel
         showData()
     End Sub
     Private Sub dgArtikel_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgArtikel.CellDoubleClick
+        If dgArtikel.CurrentRow Is Nothing Then Exit Sub
         dgArtikel.CurrentRow.Selected = True
         FrmArtikelUpdate.ArtikelID = dgArtikel.SelectedRows(0).Cells("ArtikelID").Value.ToString
         FrmArtikelUpdate.txtArtikelNr.Text = dgArtikel.SelectedRows(0).Cells("ArtikelNr").Value.ToString

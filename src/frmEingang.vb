@@ -300,6 +300,7 @@ Public Class FrmEingang
     End Sub
 
     Private Sub dgEingang_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgEingang.CellClick
+        If dgEingang.CurrentRow Is Nothing Then Exit Sub
         dgEingang.CurrentRow.Selected = True
 
     End Sub
