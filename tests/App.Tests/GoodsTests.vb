@@ -88,6 +88,54 @@ Public Class GoodsTests
         Assert.Equal("8", Value("select Restliche from Eingang where EingangID = " & lot))
     End Sub
 
+    ' Basket and pending rows of two articles are booked each under its own article and receipt;
+    ' declining the question on a repeated compensation takes the rows already written out of the grid.
+    <Fact>
+    Public Sub RowsOfTwoArticlesAreBookedUnderTheirOwnAndWrittenRowsLeaveThePendingGrid()
+        MasterData("V16")
+        MasterData("V17")
+        Dim lot1 As String = Receive("V16", "10", "1", "V16 a")
+        Dim lot2 As String = Receive("V17", "5", "1", "V17 a")
+        Using form As New FrmAusgang
+            form.Show()
+            Choose(form.cboKunde, "V16")
+            Choose(form.cboProjekt, "V16-P1")
+            For Each item As String() In {({"V16", lot1, "3"}), ({"V17", lot2, "2"})}
+                Choose(form.cboArtikel, item(0))
+                SelectRow(form.dgAusgang, "EingangID", item(1))
+                form.txtAnzahl.Text = item(2)
+                form.txtEinzelPreis.Text = "4"
+                Click(form.cmdWarenkorb)
+            Next
+            Assert.Equal("Die daten sind gespeichert", Click(form.cmdSave))
+        End Using
+        Assert.True(RowExists("AusgangDescriptive", "ArtikelNr = 'V16' and Anzahl = 3"))
+        Assert.Equal({"7", "3"}, {Value("select Restliche from Eingang where EingangID = " & lot1), Value("select Restliche from Eingang where EingangID = " & lot2)})
+        Using form As New FrmEntschadung
+            form.Show()
+            form.dtDatum.Value = New Date(2024, 4, 2)
+            Dim pend = Sub(nr As String, lot As String, anzahl As String)
+                           Choose(form.cboArtikel, nr)
+                           SelectRow(form.dgArtikel, "EingangID", lot)
+                           form.txtAnzahl.Text = anzahl
+                           Click(form.cmdEintragen)
+                           form.txtBemerkung.Text = "nass"
+                       End Sub
+            pend("V16", lot1, "2")
+            pend("V17", lot2, "1")
+            Assert.Equal("Die daten sind gespeichert", Click(form.cmdSave))
+            Assert.True(RowExists("Entschadung e inner join Artikel a on a.ArtikelID = e.ArtikelID", "a.ArtikelNr = 'V16' and e.EingangID = " & lot1))
+            Assert.Equal({"5", "2"}, {Value("select Restliche from Eingang where EingangID = " & lot1), Value("select Restliche from Eingang where EingangID = " & lot2)})
+            pend("V17", lot2, "2")
+            pend("V16", lot1, "2")
+            Assert.Contains("bereit existiert.", Click(form.cmdSave, DialogResult.No))
+            Assert.Equal(1, form.dgEntschadigt.Rows.Count)
+            Click(form.cmdSave, DialogResult.Yes)
+        End Using
+        Assert.Equal(2, Rows("select * from Entschadung where EingangID = " & lot2).Count)
+        Assert.Equal({"3", "0"}, {Value("select Restliche from Eingang where EingangID = " & lot1), Value("select Restliche from Eingang where EingangID = " & lot2)})
+    End Sub
+
     <Fact>
     Public Sub PlacementMovesAReceiptWithoutStoragePlaceToTheChosenOne()
         MasterData("V11")

@@ -17,6 +17,8 @@ Public Class MasterDataTests
             form.txtArtikelNr.Text = "v2"
             form.txtArtikelName.Text = "Doppelt"
             Assert.StartsWith("Die Artikelnummer v2 existiert bereit", Click(form.cmdSave, DialogResult.No))
+            Click(form.cmdSave, DialogResult.Yes)
+            Assert.Equal("Doppelt", Value("select ArtikelName from Artikel where ArtikelNr = 'V2'"))
             SelectRow(form.dgArtikel, "ArtikelNr", "V2")
             Click(form.cmdEdit)
             form.txtArtikelName.Text = "Mutter"
@@ -39,6 +41,10 @@ Public Class MasterDataTests
             Assert.Equal("", Click(form.cmdSave))
             form.txtLieferantNr.Text = "V1"
             Assert.StartsWith("Die Lieferantnummer V1 existiert bereit.", Click(form.cmdSave, DialogResult.No))
+            form.txtLieferantName.Text = "Muster"
+            form.txtLieferantAddress.Text = "Ring 1"
+            Click(form.cmdSave, DialogResult.Yes)
+            Assert.Equal({"Ring 1"}, GridRows(form.dgLieferant, "LieferantNr", "V1").Select(Function(r) r.Cells("LieferantAddress").Value.ToString).ToArray())
             SelectRow(form.dgLieferant, "LieferantNr", "V1")
             Click(form.cmdEdit)
             form.txtLieferantAddress.Text = "Ring 2"
@@ -65,6 +71,14 @@ Public Class MasterDataTests
             form.txtLagerOrtBemerkung.Text = "Keller"
             Click(form.cmdSave)
             Assert.Equal("Keller", Value("select LagerOrtBemerkung from LagerOrt where LagerOrtName = 'V3 Halle'"))
+            form.txtLagerOrtName.Text = "V3 Keller"
+            Click(form.cmdSave)
+            SelectRow(form.dgLagerOrt, "LagerOrtName", "V3 Keller")
+            Click(form.cmdEdit)
+            form.txtLagerOrtName.Text = "V3 Halle"
+            Assert.Equal("Die LagerOrt V3 Halle existiert bereit", Click(form.cmdSave))
+            Assert.Equal(1, Rows("select * from LagerOrt where LagerOrtName = 'V3 Halle'").Count)
+            Click(form.cmdZurück)
             SelectRow(form.dgLagerOrt, "LagerOrtName", "V3 Halle")
             Click(form.cmdDelete, DialogResult.Yes)
             Assert.False(RowExists("LagerOrt", "LagerOrtName = 'V3 Halle'"))
@@ -129,6 +143,14 @@ Public Class MasterDataTests
             form.txtProjektBemerkung.Text = "jährlich"
             Click(form.cmdSave)
             Assert.Equal("jährlich", Value("select ProjektBemerkung from Projekt where ProjektName = 'V14'"))
+            form.txtProjektname.Text = "V14 b"
+            Click(form.cmdSave)
+            SelectRow(form.dgProjekt, "ProjektName", "V14 b")
+            Click(form.cmdEdit)
+            form.txtProjektname.Text = "V14"
+            Assert.Equal("Die LagerOrt V14 existiert bereit", Click(form.cmdSave))
+            Assert.Equal(1, Rows("select * from Projekt where ProjektName = 'V14'").Count)
+            Click(form.cmdZurück)
             SelectRow(form.dgProjekt, "ProjektName", "V14")
             Click(form.cmdDelete)
             Assert.False(RowExists("Projekt", "ProjektName = 'V14'"))
