@@ -9,13 +9,13 @@ Public Class FrmAuswertungArtikel
         ' The combo items are added in the same order as the rows of TblArtikel.
         rowCount = globalDataset.Tables("TblArtikel").Rows.Count
         cboArtikel.Items.Clear()
-        Dim customerNameTartik As String
+        Dim artikelItem As String
         For i = 0 To rowCount - 1
-            customerNameTartik = ""
-            customerNameTartik = customerNameTartik & "[" & globalDataset.Tables("TblArtikel").Rows(i).Item("ArtikelID").ToString & "] "
-            customerNameTartik = customerNameTartik & " " & globalDataset.Tables("TblArtikel").Rows(i).Item("ArtikelNr").ToString
-            customerNameTartik = customerNameTartik & " " & globalDataset.Tables("TblArtikel").Rows(i).Item("ArtikelName").ToString
-            cboArtikel.Items.Add(customerNameTartik)
+            artikelItem = ""
+            artikelItem = artikelItem & "[" & globalDataset.Tables("TblArtikel").Rows(i).Item("ArtikelID").ToString & "] "
+            artikelItem = artikelItem & " " & globalDataset.Tables("TblArtikel").Rows(i).Item("ArtikelNr").ToString
+            artikelItem = artikelItem & " " & globalDataset.Tables("TblArtikel").Rows(i).Item("ArtikelName").ToString
+            cboArtikel.Items.Add(artikelItem)
         Next i
     End Sub
 

@@ -64,13 +64,13 @@ Public Class FrmAuswertungKunde
                 clearControlsWhenNoRecordsFound()
             Else
                 ' there are record(s)
-                Dim totalQty, totalVigami, totalEinkuafK, sGewinn As String
+                Dim totalQty, totalVerkaufPreis, totalEinkaufPreis, sGewinn As String
                 totalQty = globalDataset.Tables("TblSummaryKundeProjektGewinn").Rows(0).Item("GesamtVerkauftAnzahl").ToString
-                totalVigami = globalDataset.Tables("TblSummaryKundeProjektGewinn").Rows(0).Item("VerkauftPreis").ToString
+                totalVerkaufPreis = globalDataset.Tables("TblSummaryKundeProjektGewinn").Rows(0).Item("VerkauftPreis").ToString
                 txtGesamtVerkaufteAnzahl.Text = totalQty
-                txtGesamtVerkaufPreis.Text = totalVigami
-                totalEinkuafK = globalDataset.Tables("TblSummaryKundeProjektGewinn").Rows(0).Item("einkaufPreis").ToString
-                txtGesamtKaufPreisDerVerkaufteArtikels.Text = totalEinkuafK
+                txtGesamtVerkaufPreis.Text = totalVerkaufPreis
+                totalEinkaufPreis = globalDataset.Tables("TblSummaryKundeProjektGewinn").Rows(0).Item("einkaufPreis").ToString
+                txtGesamtKaufPreisDerVerkaufteArtikels.Text = totalEinkaufPreis
                 ' Val turns an empty or null profit into 0, so profit shows 0 while the other
                 ' fields show empty.
                 sGewinn = Val(globalDataset.Tables("TblSummaryKundeProjektGewinn").Rows(0).Item("Gewinn").ToString)

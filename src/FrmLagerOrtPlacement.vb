@@ -22,14 +22,14 @@ Public Class FrmLagerOrtPlacement
     Private Sub FrmLagerOrtPlacement_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         setFormFonts(Me)
         PopulateArtikelTable()
-        Dim Collen As Integer = globalDataset.Tables("TblArtikel").Rows.Count
+        Dim rowCount As Integer = globalDataset.Tables("TblArtikel").Rows.Count
         PopulateLagerOrtTable()
-        Collen = globalDataset.Tables("TblLagerOrt").Rows.Count
+        rowCount = globalDataset.Tables("TblLagerOrt").Rows.Count
         cboLagerOrt.Items.Clear()
         cboVonLagerort.Items.Clear()
         Dim number As Integer
         Dim strItem As String = ""
-        For number = 0 To Collen - 1
+        For number = 0 To rowCount - 1
             strItem = ""
             ' This bracketed ID prefix is what cmdSave_Click parses back, so both must change
             ' together.

@@ -170,7 +170,7 @@ Public Class FrmEingang
             differenceAnzahlNewMinusOld = Val(txtAnzahl.Text) - Val(oldAnzahl)
             differenceEinzelpreisNewMinusOld = Val(txtEinzelPreis.Text) - Val(oldEinzelPreis)
             differenceDatumNewMinusOld = DateDiff(DateInterval.Day, dtDatum.Value, CDate(oldDatum))
-            Dim Gen As Integer = Val(oldAnzahl) - Val(oldRemaining)
+            Dim alreadyIssued As Integer = Val(oldAnzahl) - Val(oldRemaining)
             Dim remaining As Integer = oldRemaining
             Dim anzahl As String = oldAnzahl
 
@@ -178,19 +178,19 @@ Public Class FrmEingang
                 remaining = oldRemaining + differenceAnzahlNewMinusOld
                 anzahl = txtAnzahl.Text
             ElseIf differenceAnzahlNewMinusOld < 0 Then
-                If Gen > Val(txtAnzahl.Text) Then
+                If alreadyIssued > Val(txtAnzahl.Text) Then
                     MsgBox("Sie möchten den anzahl von die gewünschte Eingangseintrag zu " & txtAnzahl.Text & " veränderen." & vbNewLine & "Aber Sie haben schon " & Val(oldAnzahl) - Val(oldRemaining) & " Artikel von dieser eingang ausgegeben." & vbNewLine & "Diesen eintrag kann nicht weiter fahren. " & vbNewLine & "Bitte geben Sie den Anzahl größer als oder gleich wie " & Val(oldAnzahl) - Val(oldRemaining) & ".", MsgBoxStyle.Critical, "ACHTUNG")
                     txtAnzahl.Select()
                     Exit Sub
                 Else
-                    remaining = Val(txtAnzahl.Text) - Gen
+                    remaining = Val(txtAnzahl.Text) - alreadyIssued
                     anzahl = txtAnzahl.Text
                 End If
 
             End If
 
-            If (Not (differenceEinzelpreisNewMinusOld = 0)) And Gen > 0 Then
-                sqlStr = "Insert into Eingang(ArtikelID, LieferantID, HerstellerID, LagerortID, LieferungDatum, Anzahl, Restliche,EinzelPreis, Beschreibung, EingangIDUpdated, currentSession) values (" & c & "," & k & "," & h & "," & IIf(Len(Trim(j)) > 0, j, "Null") & ",'" & tDatum & "'," & Gen & ", 0 ," & differenceEinzelpreisNewMinusOld * -1 & ",'" & d & "'," & eingangIDToEdit & ", True)"
+            If (Not (differenceEinzelpreisNewMinusOld = 0)) And alreadyIssued > 0 Then
+                sqlStr = "Insert into Eingang(ArtikelID, LieferantID, HerstellerID, LagerortID, LieferungDatum, Anzahl, Restliche,EinzelPreis, Beschreibung, EingangIDUpdated, currentSession) values (" & c & "," & k & "," & h & "," & IIf(Len(Trim(j)) > 0, j, "Null") & ",'" & tDatum & "'," & alreadyIssued & ", 0 ," & differenceEinzelpreisNewMinusOld * -1 & ",'" & d & "'," & eingangIDToEdit & ", True)"
                 globalCommand.Connection = globalConnection
                 globalCommand.CommandText = sqlStr
                 globalCommand.ExecuteNonQuery()
