@@ -482,17 +482,15 @@ Public Class FrmAusgang
     ''' Returns 0 when no basket row has this EingangID. Verfügbar is the lot's when its row was added.
     ''' </summary>
     Private Function remainingCountBasedOnAlreadyIssued(ByVal eingangID As String) As Integer
-        Dim eingangID1 As String
         Dim anzahl As Integer
         Dim verfügbar As Integer
-        Dim rggrgrt As Integer
+        Dim issued As Integer
         Dim i As Integer
-        eingangID1 = eingangID
 
         Dim maximumRows As Integer
         maximumRows = Me.dgAusgang.Rows.Count
         For i = 0 To maximumRows - 1
-            If eingangID1 = Me.dgAusgang.Rows(i).Cells("EingangID").Value Then
+            If eingangID = Me.dgAusgang.Rows(i).Cells("EingangID").Value Then
                 verfügbar = Me.dgAusgang.Rows(i).Cells("Verfügbar").Value
                 Exit For
             End If
@@ -503,14 +501,14 @@ Public Class FrmAusgang
         cnt = Me.dgWarenKorb.Rows.Count
         For i = 0 To cnt - 1
             eingangIDFromRow = Me.dgWarenKorb.Rows(i).Cells("EingangID").Value
-            If eingangID1 = eingangIDFromRow Then
+            If eingangID = eingangIDFromRow Then
                 ' Val gives 0 for non-numeric text. A fractional result is rounded when it is
                 ' stored in the Integer.
                 anzahl = Val(Me.dgWarenKorb.Rows(i).Cells("Anzahl").Value)
-                rggrgrt = rggrgrt + anzahl
+                issued = issued + anzahl
                 verfügbar = Val(Me.dgWarenKorb.Rows(i).Tag)
 
-                remainingCountBasedOnAlreadyIssued = verfügbar - rggrgrt
+                remainingCountBasedOnAlreadyIssued = verfügbar - issued
             End If
         Next
         Exit Function
@@ -521,22 +519,20 @@ Public Class FrmAusgang
     ''' matches.
     ''' </summary>
     Private Function alreadyIssuedFromCurrentEingangID(ByVal eingangID As String) As Integer
-        Dim eingangID1 As String
         Dim anzahl As Integer
         Dim i As Integer
-        eingangID1 = eingangID
-        Dim remark As Integer
+        Dim issued As Integer
         Dim cnt2 As Integer
         cnt2 = dgWarenKorb.Rows.Count
         For i = 0 To cnt2 - 1
 
             Dim eingangIDFromRow As String
             eingangIDFromRow = Me.dgWarenKorb.Rows(i).Cells("EingangID").Value
-            If eingangID1 = eingangIDFromRow Then
+            If eingangID = eingangIDFromRow Then
                 anzahl = Val(Me.dgWarenKorb.Rows(i).Cells("Anzahl").Value)
-                remark = remark + anzahl
+                issued = issued + anzahl
 
-                alreadyIssuedFromCurrentEingangID = remark
+                alreadyIssuedFromCurrentEingangID = issued
             End If
 
         Next
