@@ -487,15 +487,6 @@ Public Class FrmAusgang
         Dim issued As Integer
         Dim i As Integer
 
-        Dim maximumRows As Integer
-        maximumRows = Me.dgAusgang.Rows.Count
-        For i = 0 To maximumRows - 1
-            If eingangID = Me.dgAusgang.Rows(i).Cells("EingangID").Value Then
-                verfügbar = Me.dgAusgang.Rows(i).Cells("Verfügbar").Value
-                Exit For
-            End If
-        Next
-
         Dim eingangIDFromRow As String
         Dim cnt As Integer
         cnt = Me.dgWarenKorb.Rows.Count

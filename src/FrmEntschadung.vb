@@ -263,13 +263,6 @@ Public Class FrmEntschadung
     Private Function remainingCountBasedOnAlreadyIssued(ByVal eingangID As String) As Integer
         Dim rowCount, aktuelleRestlicheAnzahl, thebreitstellung, i, newRestliche As Integer
         Dim eingangIDtoCheck As String
-        rowCount = dgArtikel.Rows.Count
-        For i = 0 To rowCount - 1
-            If eingangID = dgArtikel.Rows(i).Cells("EingangID").Value Then
-                aktuelleRestlicheAnzahl = dgArtikel.Rows(i).Cells("Verfügbar").Value
-                Exit For
-            End If
-        Next
         rowCount = dgEntschadigt.Rows.Count
         For i = 0 To rowCount - 1
             eingangIDtoCheck = dgEntschadigt.Rows(i).Cells("EingangID").Value
