@@ -207,8 +207,8 @@ Public Class FrmAusgang
 
             ' Numbers are formatted with the invariant culture so the query always uses a '.'
             ' decimal point. Apostrophes in the remark are doubled for the SQL literal. When a
-            ' match is found, Exit Sub stops the loop, but rows inserted in earlier iterations
-            ' stay saved.
+            ' match is found, Exit Sub stops the loop; rows inserted in earlier iterations stay
+            ' saved and leave the basket, and the later rows of their lots keep what is left.
             If RowExists("Ausgang", "ArtikelID = " + artikelID + " and KundenID = " + kundenID + " and projektID = " + projektID + " and AusgangDatum = #" + dtDatum.Value.ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture) + "# and  Anzahl = " + Val(anzahl).ToString(Globalization.CultureInfo.InvariantCulture) + " and einzelverkaufpreis = " + Val(vkpries).ToString(Globalization.CultureInfo.InvariantCulture) + " and ausgangBemerkung = '" + Replace(bem, "'", "''") + "'") = True Then
                 Call PopulateArtikelTable()
 
@@ -231,6 +231,15 @@ Public Class FrmAusgang
                         "Anzahl: " + anzahl + vbCrLf + _
                         "Einzelpries: " + vkpries + vbCrLf + _
                         " existiert bereit")
+                Dim geschrieben, rest As Integer
+                For geschrieben = i - 1 To 0 Step -1
+                    For rest = geschrieben + 1 To dgWarenKorb.Rows.Count - 1
+                        If dgWarenKorb.Rows(rest).Cells("EingangID").Value = dgWarenKorb.Rows(geschrieben).Cells("EingangID").Value Then
+                            dgWarenKorb.Rows(rest).Tag = Val(dgWarenKorb.Rows(rest).Tag) - Val(dgWarenKorb.Rows(geschrieben).Cells("Anzahl").Value)
+                        End If
+                    Next
+                    dgWarenKorb.Rows.RemoveAt(geschrieben)
+                Next
                 Exit Sub
 
 

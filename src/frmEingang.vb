@@ -141,7 +141,7 @@ Public Class FrmEingang
             MsgBox("Bitte geben Sie der einzelpreis numerisch ein")
             Exit Sub
         Else
-            g = Trim(txtEinzelPreis.Text)
+            g = CDbl(Trim(txtEinzelPreis.Text)).ToString(System.Globalization.CultureInfo.InvariantCulture)
         End If
 
         d = Replace(Trim(txtBeschreibung.Text), "'", "''")
@@ -168,7 +168,7 @@ Public Class FrmEingang
         End If
         If eingangIDToEdit <> "" Then
             differenceAnzahlNewMinusOld = Val(txtAnzahl.Text) - Val(oldAnzahl)
-            differenceEinzelpreisNewMinusOld = Val(txtEinzelPreis.Text) - Val(oldEinzelPreis)
+            differenceEinzelpreisNewMinusOld = CDbl(Trim(txtEinzelPreis.Text)) - CDbl(oldEinzelPreis)
             differenceDatumNewMinusOld = DateDiff(DateInterval.Day, dtDatum.Value, CDate(oldDatum))
             Dim alreadyIssued As Integer = Val(oldAnzahl) - Val(oldRemaining)
             Dim remaining As Integer = oldRemaining
@@ -190,7 +190,7 @@ Public Class FrmEingang
             End If
 
             If (Not (differenceEinzelpreisNewMinusOld = 0)) And alreadyIssued > 0 Then
-                sqlStr = "Insert into Eingang(ArtikelID, LieferantID, HerstellerID, LagerortID, LieferungDatum, Anzahl, Restliche,EinzelPreis, Beschreibung, EingangIDUpdated, currentSession) values (" & c & "," & k & "," & h & "," & IIf(Len(Trim(j)) > 0, j, "Null") & ",'" & tDatum & "'," & alreadyIssued & ", 0 ," & differenceEinzelpreisNewMinusOld * -1 & ",'" & d & "'," & eingangIDToEdit & ", True)"
+                sqlStr = "Insert into Eingang(ArtikelID, LieferantID, HerstellerID, LagerortID, LieferungDatum, Anzahl, Restliche,EinzelPreis, Beschreibung, EingangIDUpdated, currentSession) values (" & c & "," & k & "," & h & "," & IIf(Len(Trim(j)) > 0, j, "Null") & ",'" & tDatum & "'," & alreadyIssued & ", 0 ," & (differenceEinzelpreisNewMinusOld * -1).ToString(System.Globalization.CultureInfo.InvariantCulture) & ",'" & d & "'," & eingangIDToEdit & ", True)"
                 globalCommand.Connection = globalConnection
                 globalCommand.CommandText = sqlStr
                 globalCommand.ExecuteNonQuery()

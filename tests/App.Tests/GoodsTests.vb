@@ -134,6 +134,46 @@ Public Class GoodsTests
         End Using
         Assert.Equal(2, Rows("select * from Entschadung where EingangID = " & lot2).Count)
         Assert.Equal({"3", "0"}, {Value("select Restliche from Eingang where EingangID = " & lot1), Value("select Restliche from Eingang where EingangID = " & lot2)})
+        Dim lot3 As String = Receive("V17", "5", "2", "V17 b")
+        Using form As New FrmAusgang
+            form.Show()
+            Choose(form.cboKunde, "V16")
+            Choose(form.cboProjekt, "V16-P1")
+            For Each item As String() In {({"V17", lot3, "1"}), ({"V16", lot1, "3"})}
+                Choose(form.cboArtikel, item(0))
+                SelectRow(form.dgAusgang, "EingangID", item(1))
+                form.txtAnzahl.Text = item(2)
+                form.txtEinzelPreis.Text = "4"
+                Click(form.cmdWarenkorb)
+            Next
+            Assert.Contains("existiert bereit", Click(form.cmdSave))
+            Assert.Equal({lot1}, form.dgWarenKorb.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells("EingangID").Value.ToString).ToArray())
+        End Using
+        Assert.Equal("4", Value("select Restliche from Eingang where EingangID = " & lot3))
+    End Sub
+
+    ' On a German system a price is typed, and shown for an edit, with a decimal comma.
+    <Fact>
+    Public Sub APriceWithADecimalCommaIsStoredAndCorrectedOnAGermanSystem()
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            MasterData("R3")
+            Dim lot As String = Receive("R3", "10", "2,5", "R3 a")
+            Issue("R3", "R3-P1", "", {lot, "4", "5"})
+            Using form As New FrmEingang
+                form.Show()
+                Click(form.cmdRefresh)
+                SelectRow(form.dgEingang, "EingangID", lot)
+                Click(form.cmdEdit)
+                form.chkLagerOrt.Checked = False
+                form.txtEinzelPreis.Text = "2,25"
+                Assert.Equal("", Click(form.cmdSave))
+            End Using
+            Assert.Equal({2.25, 0.25}, {CDbl(Value("select EinzelPreis from Eingang where EingangID = " & lot)), CDbl(Value("select EinzelPreis from Eingang where EingangIDUpdated = " & lot))})
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
     End Sub
 
     <Fact>
