@@ -72,7 +72,7 @@ namespace Warehouse.WebApi
 
                     var resultJSON = new
                     {
-                        user1.Password,
+                        Password = "",
                         user1.workshop,
                         user1.Username,
                         user1.UserId,
@@ -109,7 +109,7 @@ namespace Warehouse.WebApi
 
                     var resultJSON = new
                     {
-                        user1.Password,
+                        Password = "",
                         user1.workshop,
                         user1.Username,
                         user1.UserId,

@@ -36,7 +36,7 @@ namespace Warehouse.WebApi
                 containernoRegex = containernoRegex.Replace("\\", "\\\\").Replace("'", "''");
             }
             string containernos = "'" + containernoRegex.Replace(" ", "','") + "'";
-            var data = DT.ShipmentsReport(behintime, endtime, workshop, product_code, power_grade, containernos);
+            var data = DT.ShipmentsReport(behintime, endtime, workshop, product_code, power_grade, containernos, workorder);
             return Json(data);
         }
     }

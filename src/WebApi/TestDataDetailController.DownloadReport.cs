@@ -186,13 +186,12 @@ namespace Warehouse.WebApi
                 result.Content.Headers.ContentLength = fileStream.Length;
                 return result;
             }
-            catch (Exception)
+            catch (Exception ex)
             {
-
+                // Any exception in the block above ends here, and the caller gets a server error with
+                // its message.
+                return new HttpResponseMessage(HttpStatusCode.InternalServerError) { Content = new StringContent(ex.Message) };
             }
-            // Any exception in the block above ends here, so callers see 204 No Content with no
-            // error detail, not a server error.
-            return new HttpResponseMessage(HttpStatusCode.NoContent);
         }
     }
 }

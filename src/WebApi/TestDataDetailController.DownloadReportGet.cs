@@ -80,9 +80,8 @@ namespace Warehouse.WebApi
                         // one row lower.
                         int rowIndex = sheet1.LastRowNum + 1;
                         row1 = sheet1.CreateRow(rowIndex);
-                        // Every field is converted with ToString on a dynamic value. A null column
-                        // value throws here, and the catch below then turns the whole export into
-                        // a 204 with no file.
+                        // Every field is converted with ToString on a dynamic value. A NULL column
+                        // comes as DBNull.Value, whose ToString is empty.
                         row1.CreateCell(0).SetCellValue(itm.container_nbr.ToString());
                         row1.GetCell(0).CellStyle = dateStyle3;
                         row1.CreateCell(1).SetCellValue(itm.pallet_nbr.ToString());
@@ -175,12 +174,12 @@ namespace Warehouse.WebApi
                     };
                     return results;
             }
-            catch (Exception)
+            catch (Exception ex)
             {
+                // Any exception in the block above ends here, and the caller gets a server error with
+                // its message.
+                return new HttpResponseMessage(HttpStatusCode.InternalServerError) { Content = new StringContent(ex.Message) };
             }
-            // Reached only when an exception was thrown above. The caller then receives 204 No
-            // Content instead of a file, with no error detail.
-            return new HttpResponseMessage(HttpStatusCode.NoContent);
         }
 
     }

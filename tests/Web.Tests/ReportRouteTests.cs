@@ -205,6 +205,7 @@ namespace Warehouse.Tests
         {
             JToken rows = Post("ShipmentsReport/ShipmentsReports", new { product_code = Product, behintime = D, endtime = "2020-03-14", containerno = Box + " " });
             Assert.Equal(new[] { Sn[0] + " 2020-03-13 10:00:00 300.5", Sn[1] + " 2020-03-13 10:00:00 301.5" }, rows.Select(r => Row(r, "serial_nbr", "outtime", "pmax")).OrderBy(s => s));
+            Assert.Empty(Post("ShipmentsReport/ShipmentsReports", new { product_code = Product, behintime = D, endtime = "2020-03-14", containerno = Box + " ", workorder = "none" + Run }));
         }
 
         [Fact]
@@ -213,6 +214,8 @@ namespace Warehouse.Tests
             var filter = new { workorder = Wo, begintime = "", endtime = "", workshop = "", serialno = "", pallet_nbr = P1, sale_order = "", containerno = "", check_nbr = "" };
             Assert.Equal(new[] { "300.5 100.17%", "301.5 100.50%" }, Post("TestDataDetail/QueryData", filter).Select(r => Row(r, "pmax", "fff")).OrderBy(s => s));
             Assert.Equal(new[] { "300.5", "301.5" }, Col(Post("TestDataDetail/QueryDataFake", filter), "pmax").OrderBy(s => s));
+            var record = new System.Net.Http.StringContent("{\"DownloadDataList\":[{\"ContainerNum\":\"" + Box + "\"}]}", System.Text.Encoding.UTF8, "application/json");
+            Assert.Equal(System.Net.HttpStatusCode.InternalServerError, WarehouseJobTests.Routes.PostAsync("api/TestDataDetail/DownloadFinalPowerTestReport", record).Result.StatusCode);
             JToken every = Post("MultipleTestDetail/QueryData", new { lot = "", wo = Wo, bt = "", et = "", workshop = "" });
             Assert.Equal(new[] { Sn[0] + " 300.5 300", Sn[1] + " 301.5 300", Sn[2] + " 302.5 300", Sn[4] + " 290 " }, every.Select(r => Row(r, "serial_nbr", "pmax", "EDGL")).OrderBy(s => s));
         }

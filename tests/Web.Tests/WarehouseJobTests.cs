@@ -29,7 +29,7 @@ namespace Warehouse.Tests
     /// </summary>
     public class WarehouseJobTests
     {
-        private static readonly HttpClient Client, Routes;
+        internal static readonly HttpClient Client, Routes;
         private static readonly string Run = DateTime.Now.ToString("ddHHmmssfff");
         private static readonly string Product = "PR" + Run, Workorder = "WO" + Run, BarType = "mono" + Run;
         private static int seq;
@@ -531,6 +531,7 @@ namespace Warehouse.Tests
             Assert.Equal("success", (string)Post("Permission/AddUser", new { username = user, displayname = "Li", workshop = "M1", password = "pw1", roleids = new[] { roleId } })["status"]);
             int userId = (int)Post("Permission/GetInfo", new { userid = (int?)null, username = "" }).Single(u => (string)u["Username"] == user)["UserId"];
             Post("Permission/EditUser", new { userid = userId, username = user, displayname = "Li Wei", workshop = "M2", password = "pw1", roleids = new[] { roleId } });
+            Assert.Equal("", (string)Post("Permission/GetInfo", new { userid = userId, username = user })["row"]["Password"]);
 
             Assert.Equal("Li Wei", (string)Post("Account/GetUserName", new { userid = userId })["data"]);
             Assert.Equal(user, (string)Post("Account/SearchUserName", new { userId })["username"]);
@@ -569,6 +570,7 @@ namespace Warehouse.Tests
                 Assert.Equal("success", (string)Post("Permission/AddUser", new { username = user, displayname = "Wang", workshop = "M1", password = "pw", roleids = new int[0] })["status"]);
                 int userId = Convert.ToInt32(MySql("select UserId from tusers where Username = @p0", user));
                 Assert.Equal("Wang", (string)Post("Account/GetUserName", new { userid = userId })["data"]);
+                Assert.Equal("", (string)Post("Permission/GetInfo", new { userid = userId, username = user })["row"]["Password"]);
                 Post("Permission/DelUser", new { userids = new[] { userId } });
                 object role = MySql("insert into troles(RoleName) values (@p0); select last_insert_id()", Key("R"));
                 object permission = MySql("insert into tpermission(PermissionName) values (@p0); select last_insert_id()", Key("P"));

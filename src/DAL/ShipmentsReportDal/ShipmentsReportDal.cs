@@ -12,7 +12,7 @@ namespace Warehouse.DAL.ShipmentsReportDal
 {
     public class ShipmentsReportDal
     {
-        public List<dynamic> ShipmentsReport(string StartDateTime, string EndDateTime, string WorkShop, string product_code, string power_grade, string containerno)
+        public List<dynamic> ShipmentsReport(string StartDateTime, string EndDateTime, string WorkShop, string product_code, string power_grade, string containerno, string workorder = null)
         {
             using (mesModel db = new mesModel())
             {
@@ -46,6 +46,15 @@ namespace Warehouse.DAL.ShipmentsReportDal
                         containers[i] = "'" + containers[i].Trim().Trim('\'').Replace("'", "''") + "'";
                     }
                     sqlcontainerno += " and e.containerno in( " + string.Join(",", containers) + " )   ";
+                }
+                if (!string.IsNullOrEmpty(workorder) && workorder != "''")
+                {
+                    string[] workorders = workorder.Split(',');
+                    for (int i = 0; i < workorders.Length; i++)
+                    {
+                        workorders[i] = "'" + workorders[i].Trim().Trim('\'').Replace("'", "''") + "'";
+                    }
+                    sqlcontainerno += " and b.workorder in( " + string.Join(",", workorders) + " )   ";
                 }
                 sql = @"
 SELECT CONVERT(varchar(100), g.shipmenttime, 120) as outtime,h.sale_order as orderid,f.descriptions as area_code,

@@ -348,12 +348,11 @@ namespace SelvaNor.BLL
                 N(sale_order)), 14);
         }
 
-        //The route's rows have no work-order filter: workorders is not used.
         public DataTable ShipmentsReportDT(string bt, string et, string workshop, string containerno, string product_code,
             string workorders)
         {
             return Table(new ShipmentsReportDal().ShipmentsReport(N(bt), N(et), N(workshop), N(product_code), "",
-                InList(containerno)), 20);
+                InList(containerno), N(workorders)), 20);
         }
 
         public DataTable PackCapacityDT(string saleorder, string workorder, string workshop)

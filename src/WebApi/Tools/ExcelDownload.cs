@@ -54,37 +54,84 @@ namespace Warehouse.WebApi.Tools
                     row.CreateCell(j).SetCellValue(TitleList[j]);
                     row.GetCell(j).CellStyle = style;
                 }
-                // Only twelve columns are filled per record, while the header has many more
-                // titles, so the remaining header columns stay empty in data rows.
+                // Each record fills the columns in the order of TitleList.
                 foreach (dynamic item in model.DownloadDataList.ToList())
                 {
                     // 基准行+1为寻址行
                     int FixedRowIndex = sheet1.LastRowNum + 1;
                     row = sheet1.CreateRow(FixedRowIndex);
-                    row.CreateCell(0).SetCellValue(item.Name);
+                    row.CreateCell(0).SetCellValue(item.ContainerNum.Value);
                     row.GetCell(0).CellStyle = style;
-                    row.CreateCell(1).SetCellValue(item.ManagerName);
+                    row.CreateCell(1).SetCellValue(item.PalletNum.Value);
                     row.GetCell(1).CellStyle = style;
-                    row.CreateCell(2).SetCellValue(item.IndustryName);
+                    row.CreateCell(2).SetCellValue(item.PackRank.Value);
                     row.GetCell(2).CellStyle = style;
-                    row.CreateCell(3).SetCellValue(item.TodayMessage);
+                    row.CreateCell(3).SetCellValue(item.WorkOrder.Value);
                     row.GetCell(3).CellStyle = style;
-                    row.CreateCell(4).SetCellValue(item.TodayUseScore);
+                    row.CreateCell(4).SetCellValue(item.OrderNum.Value);
                     row.GetCell(4).CellStyle = style;
-                    row.CreateCell(5).SetCellValue(item.MonthUseScore);
+                    row.CreateCell(5).SetCellValue(item.SerialNum.Value);
                     row.GetCell(5).CellStyle = style;
-                    row.CreateCell(6).SetCellValue(item.AllUseScore);
+                    row.CreateCell(6).SetCellValue(item.TestTime.Value);
                     row.GetCell(6).CellStyle = style;
-                    row.CreateCell(7).SetCellValue(item.RemainScore);
+                    row.CreateCell(7).SetCellValue(item.TestMachineNum.Value);
                     row.GetCell(7).CellStyle = style;
-                    row.CreateCell(8).SetCellValue(item.RemainMessage);
+                    row.CreateCell(8).SetCellValue(item.PowerGrade.Value);
                     row.GetCell(8).CellStyle = style;
-                    row.CreateCell(9).SetCellValue(item.MonthGetScore);
+                    row.CreateCell(9).SetCellValue(item.CurrentGrade.Value);
                     row.GetCell(9).CellStyle = style;
-                    row.CreateCell(10).SetCellValue(item.AllGetScore);
+                    row.CreateCell(10).SetCellValue(item.AppearanceGrade.Value);
                     row.GetCell(10).CellStyle = style;
-                    row.CreateCell(11).SetCellValue(item.RemainNoPScore);
+                    row.CreateCell(11).SetCellValue(item.ElGrade.Value);
                     row.GetCell(11).CellStyle = style;
+                    row.CreateCell(12).SetCellValue(item.FinalGrade.Value);
+                    row.GetCell(12).CellStyle = style;
+                    row.CreateCell(13).SetCellValue(item.Pmax.Value);
+                    row.GetCell(13).CellStyle = style;
+                    row.CreateCell(14).SetCellValue(item.ISC.Value);
+                    row.GetCell(14).CellStyle = style;
+                    row.CreateCell(15).SetCellValue(item.VOC.Value);
+                    row.GetCell(15).CellStyle = style;
+                    row.CreateCell(16).SetCellValue(item.IPM.Value);
+                    row.GetCell(16).CellStyle = style;
+                    row.CreateCell(17).SetCellValue(item.VPM.Value);
+                    row.GetCell(17).CellStyle = style;
+                    row.CreateCell(18).SetCellValue(item.FF.Value);
+                    row.GetCell(18).CellStyle = style;
+                    row.CreateCell(19).SetCellValue(item.RS.Value);
+                    row.GetCell(19).CellStyle = style;
+                    row.CreateCell(20).SetCellValue(item.RSH.Value);
+                    row.GetCell(20).CellStyle = style;
+                    row.CreateCell(21).SetCellValue(item.EFF.Value);
+                    row.GetCell(21).CellStyle = style;
+                    row.CreateCell(22).SetCellValue(item.Envtmp.Value);
+                    row.GetCell(22).CellStyle = style;
+                    row.CreateCell(23).SetCellValue(item.Tmod.Value);
+                    row.GetCell(23).CellStyle = style;
+                    row.CreateCell(24).SetCellValue(item.BatteryChipManufacturers.Value);
+                    row.GetCell(24).CellStyle = style;
+                    row.CreateCell(25).SetCellValue(item.SingleChipPower.Value);
+                    row.GetCell(25).CellStyle = style;
+                    row.CreateCell(26).SetCellValue(item.BatteryChipColor.Value);
+                    row.GetCell(26).CellStyle = style;
+                    row.CreateCell(27).SetCellValue(item.BatteryChipGrade.Value);
+                    row.GetCell(27).CellStyle = style;
+                    row.CreateCell(28).SetCellValue(item.BatteryChipType.Value);
+                    row.GetCell(28).CellStyle = style;
+                    row.CreateCell(29).SetCellValue(item.BatteryChipEfficiencyFile.Value);
+                    row.GetCell(29).CellStyle = style;
+                    row.CreateCell(30).SetCellValue(item.PalletStatus.Value);
+                    row.GetCell(30).CellStyle = style;
+                    row.CreateCell(31).SetCellValue(item.BatteryChipCount.Value);
+                    row.GetCell(31).CellStyle = style;
+                    row.CreateCell(32).SetCellValue(item.RatedPower.Value);
+                    row.GetCell(32).CellStyle = style;
+                    row.CreateCell(33).SetCellValue(item.ROI.Value);
+                    row.GetCell(33).CellStyle = style;
+                    row.CreateCell(34).SetCellValue(item.CrystalType.Value);
+                    row.GetCell(34).CellStyle = style;
+                    row.CreateCell(35).SetCellValue(item.BatteryChipSize.Value);
+                    row.GetCell(35).CellStyle = style;
                 }
                 //生成文件夹名称
                 string CreateTimeString = DateTime.Now.ToString("yyyy-MM-dd");
