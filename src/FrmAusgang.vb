@@ -231,15 +231,7 @@ Public Class FrmAusgang
                         "Anzahl: " + anzahl + vbCrLf + _
                         "Einzelpries: " + vkpries + vbCrLf + _
                         " existiert bereit")
-                Dim geschrieben, rest As Integer
-                For geschrieben = i - 1 To 0 Step -1
-                    For rest = geschrieben + 1 To dgWarenKorb.Rows.Count - 1
-                        If dgWarenKorb.Rows(rest).Cells("EingangID").Value = dgWarenKorb.Rows(geschrieben).Cells("EingangID").Value Then
-                            dgWarenKorb.Rows(rest).Tag = Val(dgWarenKorb.Rows(rest).Tag) - Val(dgWarenKorb.Rows(geschrieben).Cells("Anzahl").Value)
-                        End If
-                    Next
-                    dgWarenKorb.Rows.RemoveAt(geschrieben)
-                Next
+                RemoveWrittenRows(dgWarenKorb, i)
                 Exit Sub
 
 

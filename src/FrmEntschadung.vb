@@ -214,15 +214,7 @@ Public Class FrmEntschadung
                 ' Any answer but Yes stops the loop; the earlier rows of this loop, already written,
                 ' leave the pending grid, and the later rows of their receipts keep what is left.
                 If MsgBox(theNachricht, MsgBoxStyle.YesNoCancel) <> MsgBoxResult.Yes Then
-                    Dim geschrieben, rest As Integer
-                    For geschrieben = i - 1 To 0 Step -1
-                        For rest = geschrieben + 1 To dgEntschadigt.Rows.Count - 1
-                            If dgEntschadigt.Rows(rest).Cells("EingangID").Value = dgEntschadigt.Rows(geschrieben).Cells("EingangID").Value Then
-                                dgEntschadigt.Rows(rest).Tag = Val(dgEntschadigt.Rows(rest).Tag) - Val(dgEntschadigt.Rows(geschrieben).Cells("Anzahl").Value)
-                            End If
-                        Next
-                        dgEntschadigt.Rows.RemoveAt(geschrieben)
-                    Next
+                    RemoveWrittenRows(dgEntschadigt, i)
                     Exit Sub
                 End If
             End If 'ende der eintrag existierung prüfung

@@ -148,6 +148,20 @@ Module PublicModule
         Return bExists
     End Function
 
+    ' The first written rows of a pending grid (FrmAusgang's basket, FrmEntschadung's pending rows),
+    ' already saved, leave it; the later rows of their receipts keep in their Tag what is left of it.
+    Public Sub RemoveWrittenRows(ByVal grid As DataGridView, ByVal written As Integer)
+        Dim geschrieben, rest As Integer
+        For geschrieben = written - 1 To 0 Step -1
+            For rest = geschrieben + 1 To grid.Rows.Count - 1
+                If grid.Rows(rest).Cells("EingangID").Value = grid.Rows(geschrieben).Cells("EingangID").Value Then
+                    grid.Rows(rest).Tag = Val(grid.Rows(rest).Tag) - Val(grid.Rows(geschrieben).Cells("Anzahl").Value)
+                End If
+            Next
+            grid.Rows.RemoveAt(geschrieben)
+        Next
+    End Sub
+
     Public Function RowExists(ByVal tableName As String, ByVal Condition As String) As Boolean
         sqlStr = "select * from  " & tableName & " where " & Condition
         Dim bExists As Boolean = False

@@ -66,80 +66,7 @@ namespace Warehouse.WebApi
                     int rowIndex1 = sheet1.LastRowNum + 1;
                     //从工作簿末尾创建一行
                     row1 = sheet.CreateRow(rowIndex1);
-                    // Cell positions 0 to 35 must follow headerList order; inserting a column
-                    // means shifting every later index and the header entry together.
-                    row1.CreateCell(0).SetCellValue(item.ContainerNum.Value);
-                    row1.GetCell(0).CellStyle = style;
-                    row1.CreateCell(1).SetCellValue(item.PalletNum.Value);
-                    row1.GetCell(1).CellStyle = style;
-                    row1.CreateCell(2).SetCellValue(item.PackRank.Value);
-                    row1.GetCell(2).CellStyle = style;
-                    row1.CreateCell(3).SetCellValue(item.WorkOrder.Value);
-                    row1.GetCell(3).CellStyle = style;
-                    row1.CreateCell(4).SetCellValue(item.OrderNum.Value);
-                    row1.GetCell(4).CellStyle = style;
-                    row1.CreateCell(5).SetCellValue(item.SerialNum.Value);
-                    row1.GetCell(5).CellStyle = style;
-                    row1.CreateCell(6).SetCellValue(item.TestTime.Value);
-                    row1.GetCell(6).CellStyle = style;
-                    row1.CreateCell(7).SetCellValue(item.TestMachineNum.Value);
-                    row1.GetCell(7).CellStyle = style;
-                    row1.CreateCell(8).SetCellValue(item.PowerGrade.Value);
-                    row1.GetCell(8).CellStyle = style;
-                    row1.CreateCell(9).SetCellValue(item.CurrentGrade.Value);
-                    row1.GetCell(9).CellStyle = style;
-                    row1.CreateCell(10).SetCellValue(item.AppearanceGrade.Value);
-                    row1.GetCell(10).CellStyle = style;
-                    row1.CreateCell(11).SetCellValue(item.ElGrade.Value);
-                    row1.GetCell(11).CellStyle = style;
-                    row1.CreateCell(12).SetCellValue(item.FinalGrade.Value);
-                    row1.GetCell(12).CellStyle = style;
-                    row1.CreateCell(13).SetCellValue(item.Pmax.Value);
-                    row1.GetCell(13).CellStyle = style;
-                    row1.CreateCell(14).SetCellValue(item.ISC.Value);
-                    row1.GetCell(14).CellStyle = style;
-                    row1.CreateCell(15).SetCellValue(item.VOC.Value);
-                    row1.GetCell(15).CellStyle = style;
-                    row1.CreateCell(16).SetCellValue(item.IPM.Value);
-                    row1.GetCell(16).CellStyle = style;
-                    row1.CreateCell(17).SetCellValue(item.VPM.Value);
-                    row1.GetCell(17).CellStyle = style;
-                    row1.CreateCell(18).SetCellValue(item.FF.Value);
-                    row1.GetCell(18).CellStyle = style;
-                    row1.CreateCell(19).SetCellValue(item.RS.Value);
-                    row1.GetCell(19).CellStyle = style;
-                    row1.CreateCell(20).SetCellValue(item.RSH.Value);
-                    row1.GetCell(20).CellStyle = style;
-                    row1.CreateCell(21).SetCellValue(item.EFF.Value);
-                    row1.GetCell(21).CellStyle = style;
-                    row1.CreateCell(22).SetCellValue(item.Envtmp.Value);
-                    row1.GetCell(22).CellStyle = style;
-                    row1.CreateCell(23).SetCellValue(item.Tmod.Value);
-                    row1.GetCell(23).CellStyle = style;
-                    row1.CreateCell(24).SetCellValue(item.BatteryChipManufacturers.Value);
-                    row1.GetCell(24).CellStyle = style;
-                    row1.CreateCell(25).SetCellValue(item.SingleChipPower.Value);
-                    row1.GetCell(25).CellStyle = style;
-                    row1.CreateCell(26).SetCellValue(item.BatteryChipColor.Value);
-                    row1.GetCell(26).CellStyle = style;
-                    row1.CreateCell(27).SetCellValue(item.BatteryChipGrade.Value);
-                    row1.GetCell(27).CellStyle = style;
-                    row1.CreateCell(28).SetCellValue(item.BatteryChipType.Value);
-                    row1.GetCell(28).CellStyle = style;
-                    row1.CreateCell(29).SetCellValue(item.BatteryChipEfficiencyFile.Value);
-                    row1.GetCell(29).CellStyle = style;
-                    row1.CreateCell(30).SetCellValue(item.PalletStatus.Value);
-                    row1.GetCell(30).CellStyle = style;
-                    row1.CreateCell(31).SetCellValue(item.BatteryChipCount.Value);
-                    row1.GetCell(31).CellStyle = style;
-                    row1.CreateCell(32).SetCellValue(item.RatedPower.Value);
-                    row1.GetCell(32).CellStyle = style;
-                    row1.CreateCell(33).SetCellValue(item.ROI.Value);
-                    row1.GetCell(33).CellStyle = style;
-                    row1.CreateCell(34).SetCellValue(item.CrystalType.Value);
-                    row1.GetCell(34).CellStyle = style;
-                    row1.CreateCell(35).SetCellValue(item.BatteryChipSize.Value);
-                    row1.GetCell(35).CellStyle = style;
+                    FillRecordRow(row1, item, style);
                 }
                 //当前时间
                 string Data = DateTime.Now.ToString("yyyy-MM-dd");
@@ -192,6 +119,88 @@ namespace Warehouse.WebApi
                 // its message.
                 return new HttpResponseMessage(HttpStatusCode.InternalServerError) { Content = new StringContent(ex.Message) };
             }
+        }
+
+        /// <summary>
+        /// Fills one report row from a posted record, in the order of the report's 36 headings; the
+        /// download API's report of the same name fills its rows with it too.
+        /// </summary>
+        internal static void FillRecordRow(NPOI.SS.UserModel.IRow row1, dynamic item, NPOI.SS.UserModel.ICellStyle style)
+        {
+            // Cell positions 0 to 35 must follow headerList order; inserting a column
+            // means shifting every later index and the header entry together.
+            row1.CreateCell(0).SetCellValue(item.ContainerNum.Value);
+            row1.GetCell(0).CellStyle = style;
+            row1.CreateCell(1).SetCellValue(item.PalletNum.Value);
+            row1.GetCell(1).CellStyle = style;
+            row1.CreateCell(2).SetCellValue(item.PackRank.Value);
+            row1.GetCell(2).CellStyle = style;
+            row1.CreateCell(3).SetCellValue(item.WorkOrder.Value);
+            row1.GetCell(3).CellStyle = style;
+            row1.CreateCell(4).SetCellValue(item.OrderNum.Value);
+            row1.GetCell(4).CellStyle = style;
+            row1.CreateCell(5).SetCellValue(item.SerialNum.Value);
+            row1.GetCell(5).CellStyle = style;
+            row1.CreateCell(6).SetCellValue(item.TestTime.Value);
+            row1.GetCell(6).CellStyle = style;
+            row1.CreateCell(7).SetCellValue(item.TestMachineNum.Value);
+            row1.GetCell(7).CellStyle = style;
+            row1.CreateCell(8).SetCellValue(item.PowerGrade.Value);
+            row1.GetCell(8).CellStyle = style;
+            row1.CreateCell(9).SetCellValue(item.CurrentGrade.Value);
+            row1.GetCell(9).CellStyle = style;
+            row1.CreateCell(10).SetCellValue(item.AppearanceGrade.Value);
+            row1.GetCell(10).CellStyle = style;
+            row1.CreateCell(11).SetCellValue(item.ElGrade.Value);
+            row1.GetCell(11).CellStyle = style;
+            row1.CreateCell(12).SetCellValue(item.FinalGrade.Value);
+            row1.GetCell(12).CellStyle = style;
+            row1.CreateCell(13).SetCellValue(item.Pmax.Value);
+            row1.GetCell(13).CellStyle = style;
+            row1.CreateCell(14).SetCellValue(item.ISC.Value);
+            row1.GetCell(14).CellStyle = style;
+            row1.CreateCell(15).SetCellValue(item.VOC.Value);
+            row1.GetCell(15).CellStyle = style;
+            row1.CreateCell(16).SetCellValue(item.IPM.Value);
+            row1.GetCell(16).CellStyle = style;
+            row1.CreateCell(17).SetCellValue(item.VPM.Value);
+            row1.GetCell(17).CellStyle = style;
+            row1.CreateCell(18).SetCellValue(item.FF.Value);
+            row1.GetCell(18).CellStyle = style;
+            row1.CreateCell(19).SetCellValue(item.RS.Value);
+            row1.GetCell(19).CellStyle = style;
+            row1.CreateCell(20).SetCellValue(item.RSH.Value);
+            row1.GetCell(20).CellStyle = style;
+            row1.CreateCell(21).SetCellValue(item.EFF.Value);
+            row1.GetCell(21).CellStyle = style;
+            row1.CreateCell(22).SetCellValue(item.Envtmp.Value);
+            row1.GetCell(22).CellStyle = style;
+            row1.CreateCell(23).SetCellValue(item.Tmod.Value);
+            row1.GetCell(23).CellStyle = style;
+            row1.CreateCell(24).SetCellValue(item.BatteryChipManufacturers.Value);
+            row1.GetCell(24).CellStyle = style;
+            row1.CreateCell(25).SetCellValue(item.SingleChipPower.Value);
+            row1.GetCell(25).CellStyle = style;
+            row1.CreateCell(26).SetCellValue(item.BatteryChipColor.Value);
+            row1.GetCell(26).CellStyle = style;
+            row1.CreateCell(27).SetCellValue(item.BatteryChipGrade.Value);
+            row1.GetCell(27).CellStyle = style;
+            row1.CreateCell(28).SetCellValue(item.BatteryChipType.Value);
+            row1.GetCell(28).CellStyle = style;
+            row1.CreateCell(29).SetCellValue(item.BatteryChipEfficiencyFile.Value);
+            row1.GetCell(29).CellStyle = style;
+            row1.CreateCell(30).SetCellValue(item.PalletStatus.Value);
+            row1.GetCell(30).CellStyle = style;
+            row1.CreateCell(31).SetCellValue(item.BatteryChipCount.Value);
+            row1.GetCell(31).CellStyle = style;
+            row1.CreateCell(32).SetCellValue(item.RatedPower.Value);
+            row1.GetCell(32).CellStyle = style;
+            row1.CreateCell(33).SetCellValue(item.ROI.Value);
+            row1.GetCell(33).CellStyle = style;
+            row1.CreateCell(34).SetCellValue(item.CrystalType.Value);
+            row1.GetCell(34).CellStyle = style;
+            row1.CreateCell(35).SetCellValue(item.BatteryChipSize.Value);
+            row1.GetCell(35).CellStyle = style;
         }
     }
 }

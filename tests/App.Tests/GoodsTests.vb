@@ -98,15 +98,7 @@ Public Class GoodsTests
         Dim lot2 As String = Receive("V17", "5", "1", "V17 a")
         Using form As New FrmAusgang
             form.Show()
-            Choose(form.cboKunde, "V16")
-            Choose(form.cboProjekt, "V16-P1")
-            For Each item As String() In {({"V16", lot1, "3"}), ({"V17", lot2, "2"})}
-                Choose(form.cboArtikel, item(0))
-                SelectRow(form.dgAusgang, "EingangID", item(1))
-                form.txtAnzahl.Text = item(2)
-                form.txtEinzelPreis.Text = "4"
-                Click(form.cmdWarenkorb)
-            Next
+            FillBasket(form, {"V16", lot1, "3"}, {"V17", lot2, "2"})
             Assert.Equal("Die daten sind gespeichert", Click(form.cmdSave))
         End Using
         Assert.True(RowExists("AusgangDescriptive", "ArtikelNr = 'V16' and Anzahl = 3"))
@@ -137,19 +129,24 @@ Public Class GoodsTests
         Dim lot3 As String = Receive("V17", "5", "2", "V17 b")
         Using form As New FrmAusgang
             form.Show()
-            Choose(form.cboKunde, "V16")
-            Choose(form.cboProjekt, "V16-P1")
-            For Each item As String() In {({"V17", lot3, "1"}), ({"V16", lot1, "3"})}
-                Choose(form.cboArtikel, item(0))
-                SelectRow(form.dgAusgang, "EingangID", item(1))
-                form.txtAnzahl.Text = item(2)
-                form.txtEinzelPreis.Text = "4"
-                Click(form.cmdWarenkorb)
-            Next
+            FillBasket(form, {"V17", lot3, "1"}, {"V16", lot1, "3"})
             Assert.Contains("existiert bereit", Click(form.cmdSave))
             Assert.Equal({lot1}, form.dgWarenKorb.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells("EingangID").Value.ToString).ToArray())
         End Using
         Assert.Equal("4", Value("select Restliche from Eingang where EingangID = " & lot3))
+    End Sub
+
+    ' FrmAusgang's basket for customer V16 and project V16-P1: one row per {article, lot, Anzahl}, at 4.
+    Private Shared Sub FillBasket(ByVal form As FrmAusgang, ByVal ParamArray rows()() As String)
+        Choose(form.cboKunde, "V16")
+        Choose(form.cboProjekt, "V16-P1")
+        For Each item As String() In rows
+            Choose(form.cboArtikel, item(0))
+            SelectRow(form.dgAusgang, "EingangID", item(1))
+            form.txtAnzahl.Text = item(2)
+            form.txtEinzelPreis.Text = "4"
+            Click(form.cmdWarenkorb)
+        Next
     End Sub
 
     ' On a German system a price is typed, and shown for an edit, with a decimal comma.

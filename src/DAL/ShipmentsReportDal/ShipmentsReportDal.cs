@@ -40,21 +40,11 @@ namespace Warehouse.DAL.ShipmentsReportDal
                 }
                 if (!string.IsNullOrEmpty(containerno) && containerno != "''")
                 {
-                    string[] containers = containerno.Split(',');
-                    for (int i = 0; i < containers.Length; i++)
-                    {
-                        containers[i] = "'" + containers[i].Trim().Trim('\'').Replace("'", "''") + "'";
-                    }
-                    sqlcontainerno += " and e.containerno in( " + string.Join(",", containers) + " )   ";
+                    sqlcontainerno += " and e.containerno in( " + InList(containerno) + " )   ";
                 }
                 if (!string.IsNullOrEmpty(workorder) && workorder != "''")
                 {
-                    string[] workorders = workorder.Split(',');
-                    for (int i = 0; i < workorders.Length; i++)
-                    {
-                        workorders[i] = "'" + workorders[i].Trim().Trim('\'').Replace("'", "''") + "'";
-                    }
-                    sqlcontainerno += " and b.workorder in( " + string.Join(",", workorders) + " )   ";
+                    sqlcontainerno += " and b.workorder in( " + InList(workorder) + " )   ";
                 }
                 sql = @"
 SELECT CONVERT(varchar(100), g.shipmenttime, 120) as outtime,h.sale_order as orderid,f.descriptions as area_code,
@@ -80,6 +70,17 @@ d.isc,d.vpm,d.ipm,d.pmax,d.ff,a.current_grade
   where 1=1 " + sqlcontainerno;
                 var dynamicList = db.DynamicListFromSql(sql, null); return dynamicList.ToList();
             }
+        }
+
+        //A comma-separated list, its items quoted or not, as the quoted items of a SQL in list.
+        private static string InList(string list)
+        {
+            string[] items = list.Split(',');
+            for (int i = 0; i < items.Length; i++)
+            {
+                items[i] = "'" + items[i].Trim().Trim('\'').Replace("'", "''") + "'";
+            }
+            return string.Join(",", items);
         }
     }
 }
