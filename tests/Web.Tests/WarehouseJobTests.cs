@@ -403,6 +403,8 @@ namespace Warehouse.Tests
 
             Assert.Equal(new[] { returned, moved }, returns.Select(r => (string)r["pallet"]).OrderBy(p => p == moved));
             Assert.Equal(moved, (string)moves.Single()["pallet"]);
+            Assert.Equal(Sql("select locationname from wh.dbo.tstoragelocation where id = @p0", locations[0]), (string)moves.Single()["oldlocationname"]);
+            Assert.Equal(Sql("select locationname from wh.dbo.tstoragelocation where id = @p0", locations[1]), (string)moves.Single()["locationname"]);
             Assert.Equal(returned, (string)waiting.Single()["pallet_nbr"]);
         }
 

@@ -2302,7 +2302,7 @@ namespace Warehouse.Controllers.Report
         {
             var props = typeof(T).GetProperties();
             var dt = new DataTable();
-            dt.Columns.AddRange(props.Select(p => new DataColumn(p.Name, p.PropertyType)).ToArray());
+            dt.Columns.AddRange(props.Select(p => new DataColumn(p.Name, Nullable.GetUnderlyingType(p.PropertyType) ?? p.PropertyType)).ToArray());
             if (collection.Count() > 0)
             {
                 for (int i = 0; i < collection.Count(); i++)
@@ -2367,13 +2367,13 @@ namespace Warehouse.Controllers.Report
             Type type = list.AsQueryable().ElementType;
             DataTable dt = new DataTable();
             //把所有的public属性加入到集合 并添加DataTable的列    
-            Array.ForEach<PropertyInfo>(type.GetProperties(), p => { pList.Add(p); dt.Columns.Add(p.Name, p.PropertyType); });
+            Array.ForEach<PropertyInfo>(type.GetProperties(), p => { pList.Add(p); dt.Columns.Add(p.Name, Nullable.GetUnderlyingType(p.PropertyType) ?? p.PropertyType); });
             foreach (var item in list)
             {
                 //创建一个DataRow实例    
                 DataRow row = dt.NewRow();
                 //给row 赋值    
-                pList.ForEach(p => row[p.Name] = p.GetValue(item, null));
+                pList.ForEach(p => row[p.Name] = p.GetValue(item, null) ?? DBNull.Value);
                 //加入到DataTable    
                 dt.Rows.Add(row);
             }

@@ -165,7 +165,7 @@ where c.containerno is null"+s;
                 {
                     s = s +" and a.pallet in ("+pallet+") ";
                 }
-                  sql = @"SELECT a.pallet,b.locationname,c.locationname,d.Username,a.createtime
+                  sql = @"SELECT a.pallet,b.locationname as oldlocationname,c.locationname,d.Username,a.createtime
   FROM wh.dbo.tmovestocklog a
   left join wh.dbo.tstoragelocation b
   on a.oldstoragelocationid = b.id
