@@ -57,15 +57,7 @@ Public Class GoodsTests
         MasterData("R2")
         Dim lot As String = Receive("R2", "10", "2.5", "R2 a")
         Issue("R2", "R2-P1", "", {lot, "4", "5"})
-        Using form As New FrmEingang
-            form.Show()
-            Click(form.cmdRefresh)
-            SelectRow(form.dgEingang, "EingangID", lot)
-            Click(form.cmdEdit)
-            form.chkLagerOrt.Checked = False
-            form.txtEinzelPreis.Text = "3"
-            Assert.Equal("", Click(form.cmdSave))
-        End Using
+        ChangePrice(lot, "3")
         Assert.Equal({"4", "0", "-0.5", ""}, Rows("select Anzahl, Restliche, EinzelPreis, LagerOrtID from Eingang where EingangIDUpdated = " & lot)(0).ItemArray.Select(Function(v) v.ToString).ToArray())
         Assert.Equal({"3", "6"}, Rows("select EinzelPreis, Restliche from Eingang where EingangID = " & lot)(0).ItemArray.Select(Function(v) v.ToString).ToArray())
         Using form As New FrmAuswertungArtikel
@@ -136,6 +128,19 @@ Public Class GoodsTests
         Assert.Equal("4", Value("select Restliche from Eingang where EingangID = " & lot3))
     End Sub
 
+    ' Edits a receipt's price in FrmEingang, without a storage place, and saves it.
+    Private Shared Sub ChangePrice(ByVal lot As String, ByVal price As String)
+        Using form As New FrmEingang
+            form.Show()
+            Click(form.cmdRefresh)
+            SelectRow(form.dgEingang, "EingangID", lot)
+            Click(form.cmdEdit)
+            form.chkLagerOrt.Checked = False
+            form.txtEinzelPreis.Text = price
+            Assert.Equal("", Click(form.cmdSave))
+        End Using
+    End Sub
+
     ' FrmAusgang's basket for customer V16 and project V16-P1: one row per {article, lot, Anzahl}, at 4.
     Private Shared Sub FillBasket(ByVal form As FrmAusgang, ByVal ParamArray rows()() As String)
         Choose(form.cboKunde, "V16")
@@ -158,15 +163,7 @@ Public Class GoodsTests
             MasterData("R3")
             Dim lot As String = Receive("R3", "10", "2,5", "R3 a")
             Issue("R3", "R3-P1", "", {lot, "4", "5"})
-            Using form As New FrmEingang
-                form.Show()
-                Click(form.cmdRefresh)
-                SelectRow(form.dgEingang, "EingangID", lot)
-                Click(form.cmdEdit)
-                form.chkLagerOrt.Checked = False
-                form.txtEinzelPreis.Text = "2,25"
-                Assert.Equal("", Click(form.cmdSave))
-            End Using
+            ChangePrice(lot, "2,25")
             Assert.Equal({2.25, 0.25}, {CDbl(Value("select EinzelPreis from Eingang where EingangID = " & lot)), CDbl(Value("select EinzelPreis from Eingang where EingangIDUpdated = " & lot))})
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = culture
